@@ -1,0 +1,647 @@
+Imports SnpScan.Module1
+Partial Public Class frmSim
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CheckBox10 As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox11 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents TextBox21 As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBox13 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents TextBox22 As System.Windows.Forms.TextBox
+
+    Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Enter
+
+    End Sub
+
+    ''' <summary>
+    ''' NumGen or NumRep being 0 is taken to mean no run settings exist yet, so the defaults below
+    ''' are loaded.
+    ''' </summary>
+    Private Sub frmSim_Load(sender As System.Object, e As System.EventArgs)
+
+        Me.Button2.Visible = False
+        Me.ProgressBar2.Visible = False
+        Me.Label20.Visible = False
+
+        Me.Label25.Text = "Heritability of causal SNPs (0-" & Heritab & ")"
+
+        If NumGen = 0 Or NumRep = 0 Then
+            NumRep = 1
+            NumGen = 10
+            NumGenSelect = 10
+            NumInd = NumParents
+            PercSelected_w = 10
+            PercSelected_m = 10
+            optDirSelect = 1
+            GenGain = 0.0!
+            opt_Select_Ind = 1
+            NPeeds = 100
+            SnpHeri = 30
+            ' The causal-SNP heritability may not exceed the total heritability, the same upper
+            ' bound shown in Label25.
+            If SnpHeri > Heritab Then
+                SnpHeri = Heritab
+            End If
+            ' The number of SNPs used for genomic selection is capped at 10000, or at NumLoci when
+            ' fewer loci exist.
+            If NumLoci > 10000 Then
+                N_SNPs_GS = 10000
+            Else
+                N_SNPs_GS = NumLoci
+            End If
+        End If
+
+        If NumParents > 0 Then
+            Me.TextBox11.Text = "Parents"
+            Dim A As Double = arithMean(NumParents, Phenotype)
+            ' MeanNew keeps the unrounded mean. Only the displayed values are rounded to 2
+            ' decimals.
+            MeanNew = A
+            A = Math.Round(A, 2, MidpointRounding.AwayFromZero)
+            Me.TextBox13.Text = A
+            Dim B As Double = StdDev(NumParents, Phenotype)
+            B = Math.Round(B, 2, MidpointRounding.AwayFromZero)
+            Me.TextBox15.Text = B
+            Dim C As Double = MinValue(NumParents, Phenotype)
+            C = Math.Round(C, 2, MidpointRounding.AwayFromZero)
+            Me.TextBox12.Text = C
+            Dim D As Double = MaxValue(NumParents, Phenotype)
+            D = Math.Round(D, 2, MidpointRounding.AwayFromZero)
+            Me.TextBox14.Text = D
+            Me.TextBox16.Text = GenGain
+            Application.DoEvents()
+        End If
+
+        Me.TextBox1.Text = NumGen
+        Me.TextBox2.Text = NumInd
+
+        Me.TextBox3.Text = PercSelected_w
+
+        Me.TextBox4.Text = NumGenSelect
+        Me.TextBox8.Text = PercSelected_m
+        Me.TextBox5.Text = NPeeds
+        Me.TextBox6.Text = NumRep
+        Me.TextBox7.Text = SnpHeri
+        Me.TextBox9.Text = NamTrait
+        Me.TextBox21.Text = N_SNPs_GS
+        If optCausalExluded = 1 Then
+            Me.CheckBox11.Checked = True
+        Else
+            Me.CheckBox11.Checked = False
+        End If
+
+        If optDirSelect = 1 Then 'mass selection
+            Me.CheckBox1.Checked = True
+            Me.CheckBox2.Checked = False
+            Me.CheckBox3.Checked = False
+        End If
+        If optDirSelect = 2 Then 'directional selection
+            Me.CheckBox1.Checked = False
+            Me.CheckBox2.Checked = True
+            Me.CheckBox3.Checked = False
+            ' The progress bar and its label are shown only for directional selection.
+            Me.ProgressBar2.Visible = True
+            Me.Label20.Visible = True
+        End If
+        If optDirSelect = 3 Then 'genomic selection
+            Me.CheckBox1.Checked = False
+            Me.CheckBox2.Checked = False
+            Me.CheckBox3.Checked = True
+        End If
+
+        If optNoSelection = 1 Then
+            Me.CheckBox4.Checked = True
+        End If
+
+
+        If opt_Select_Ind = 1 Then
+            Me.CheckBox5.Checked = True
+            Me.CheckBox6.Checked = False
+            Me.CheckBox7.Checked = False
+            Me.CheckBox8.Checked = False
+            Me.CheckBox9.Checked = False
+        End If
+        If opt_Select_Ind = 2 Then
+            Me.CheckBox5.Checked = False
+            Me.CheckBox6.Checked = True
+            Me.CheckBox7.Checked = False
+            Me.CheckBox8.Checked = False
+            Me.CheckBox9.Checked = False
+        End If
+        If opt_Select_Ind = 3 Then
+            Me.CheckBox5.Checked = False
+            Me.CheckBox6.Checked = False
+            Me.CheckBox7.Checked = True
+            Me.CheckBox8.Checked = False
+            Me.CheckBox9.Checked = False
+        End If
+        If opt_Select_Ind = 4 Then
+            Me.CheckBox5.Checked = False
+            Me.CheckBox6.Checked = False
+            Me.CheckBox7.Checked = False
+            Me.CheckBox8.Checked = True
+            Me.CheckBox9.Checked = False
+        End If
+        ' Option 5 must stay after the selection-mode block above: it overrides that block by
+        ' ticking CheckBox4 and clearing CheckBox1 to CheckBox3.
+        If opt_Select_Ind = 5 Then
+            Me.CheckBox5.Checked = False
+            Me.CheckBox6.Checked = False
+            Me.CheckBox7.Checked = False
+            Me.CheckBox8.Checked = False
+            Me.CheckBox9.Checked = True
+            opt_Select_Ind = 5
+            Me.CheckBox5.Checked = False
+            Me.CheckBox6.Checked = False
+            Me.CheckBox7.Checked = False
+            Me.CheckBox8.Checked = False
+            Me.CheckBox4.Checked = True ' overwrite mass selection
+            Me.CheckBox1.Checked = False
+            Me.CheckBox2.Checked = False
+            Me.CheckBox3.Checked = False
+        End If
+    End Sub
+
+
+    Private Sub TestPedigrees(GenNo As Integer)
+        Dim N_NewGen As Integer
+        ProgressBar2.Minimum = 1
+        If GenNo = 1 Then
+            N_NewGen = NumParents
+        Else
+            N_NewGen = NumInd
+        End If
+        ' ReDim zeroes every Phen_Peeds cell, which the allele sums below rely on because they add
+        ' onto Phen_Peeds(i, j) without resetting it.
+        ReDim Phen_Peeds(N_NewGen, NPeeds)
+        ReDim Mean_Peeds(N_NewGen)
+        ReDim Min_Peeds(N_NewGen)
+        ReDim Max_Peeds(N_NewGen)
+        ReDim SD_Peeds(N_NewGen)
+        Me.Label20.Text = "Test progenies"
+        ' Counter rises once per progeny, so it reaches exactly N_NewGen * NPeeds, the bar
+        ' maximum.
+        ProgressBar2.Maximum = N_NewGen * NPeeds
+        Counter = 0
+        ' Only generation 1 copies the parent genotypes into the working arrays. Later generations
+        ' use w_cL and m_cL as they stand.
+        If GenNo = 1 Then '(re)create genotypes for all parents
+            ReDim w_cL(N_NewGen, NumCausalLoci)
+            ReDim m_cL(N_NewGen, NumCausalLoci)
+            For k = 1 To N_NewGen
+                For c = 1 To NumCausalLoci
+                    w_cL(k, c) = w_cL_P(k, c)
+                    m_cL(k, c) = m_cL_P(k, c)
+                Next c
+            Next k
+        End If
+        For i = 1 To N_NewGen 'offspring from successful mate combination
+            '========================================================================
+            Application.DoEvents()
+            For j = 1 To NPeeds 'number of progenies
+                Counter = Counter + 1
+                ProgressBar2.Value = Counter
+                Dim k As Integer '---------------------------------------k
+                Dim w_1 As Integer '------------------------------------w_1
+                Dim w_2 As Integer '------------------------------------w_2
+                Dim m_1 As Integer '------------------------------------m_1
+                Dim m_2 As Integer '------------------------------------m_2
+                Dim Allel_w As Integer
+                Dim Allel_m As Integer
+                Dim PHEN As Double
+                Randomize()
+                ' Rnd() lies in [0, 1) and assigning to Integer rounds to nearest, so k can come
+                ' out 0 or N_NewGen. The clamps keep the mate index in 1..N_NewGen. The mate k is
+                ' not kept apart from i, so selfing is possible.
+                k = Rnd() * (N_NewGen)
+                If k < 1 Then k = 1
+                If k > N_NewGen Then k = N_NewGen
+                Dim Num_ChromLoci As Integer = NumLoci / NumChrom
+                Dim frCM As Double = CrossOver / Num_ChromLoci
+                Dim Cnt_Crossover As Integer = 1
+                For d = 1 To NumCausalLoci
+                    Dim IsCrossover As Integer = 0
+                    Dim num_cL1 As Integer '------------------------------------num_cL
+                    num_cL1 = Num_cL(d)
+                    Dim frac As Double
+                    frac = num_cL1 / Num_ChromLoci
+                    Dim ChromNum As Integer '------------------------------------ChromLoc 
+                    ChromNum = ChromLocus(num_cL1)
+                    Dim fractF As Double
+                    If d = 1 Then
+                        fractF = frac
+                    End If
+                    ' Moving to a new chromosome always forces a fresh haplotype draw.
+                    ' Cnt_Crossover starts at 1, so a first locus on chromosome 1 gets no forced
+                    ' draw and has zero distance.
+                    If Not (ChromNum = Cnt_Crossover) Then
+                        IsCrossover = 1
+                        Cnt_Crossover = ChromNum
+                        fractF = frac
+                    Else
+                        Dim Dif_fract As Double
+                        Dim DifCM As Double
+                        Dim ChanceOfX As Double
+                        Dim RRX As Double
+                        Dif_fract = frac - fractF
+                        ' Crossover chance grows with the distance to the previous causal locus on
+                        ' the same chromosome. For example, with Num_ChromLoci = 100, CrossOver =
+                        ' 1 and loci 20 apart, Dif_fract = 0.2, frCM = 0.01 and DifCM = 0.2, so a
+                        ' crossover happens when Rnd() < 0.2, a 20% chance.
+                        DifCM = Dif_fract * frCM * 100
+                        RRX = Rnd()
+                        If RRX < DifCM Then
+                            IsCrossover = 1
+                        End If
+                        ChanceOfX = Dif_fract
+                    End If
+                    ' fractF moves to every locus, so distances are measured from the previous
+                    ' causal locus, not from the chromosome start. Only differences of frac are
+                    ' used.
+                    fractF = frac
+                    If IsCrossover = 1 Then
+                        Dim RRX As Double
+                        Dim RRY As Double
+                        RRX = Rnd()
+                        RRY = Rnd()
+                        If RRX < 0.5 Then
+                            w_1 = 1
+                            w_2 = 0
+                        Else
+                            w_1 = 0
+                            w_2 = 1
+                        End If
+                        If RRY < 0.5 Then
+                            m_1 = 1
+                            m_2 = 0
+                        Else
+                            m_1 = 0
+                            m_2 = 1
+                        End If
+                    End If
+                    ' ocena tej wartości musi być tylko raz
+                    If w_1 = 1 Then
+                        ' w_1/w_2 pick one of the two haplotypes of individual i, and m_1/m_2 pick
+                        ' one of the two haplotypes of the random mate k.
+                        Allel_w = w_cL(i, d)
+                    End If
+                    If w_2 = 1 Then
+                        Allel_w = m_cL(i, d)
+                    End If
+                    If m_1 = 1 Then
+                        Allel_m = w_cL(k, d)
+                    End If
+                    If m_2 = 1 Then
+                        Allel_m = m_cL(k, d)
+                    End If
+                    ' Alleles are coded 1 to 4. Each of the two inherited alleles adds its
+                    ' EffectAllel for this locus.
+                    For a = 1 To 4
+                        If Allel_w = a Then
+                            Phen_Peeds(i, j) = Phen_Peeds(i, j) + EffectAllel(num_cL1, a)
+                        End If
+                        If Allel_m = a Then
+                            Phen_Peeds(i, j) = Phen_Peeds(i, j) + EffectAllel(num_cL1, a)
+                        End If
+                    Next a
+                Next d
+            Next j
+            '============================================================
+            Dim PhenSD(NPeeds) As Double
+            ' Heritab is a percentage. For example, Variance = 4 and Heritab = 30 give SDEnvir = 4
+            ' * 0.7 = 2.8.
+            SDEnvir = Variance * ((100 - Heritab) / 100.0)
+            For j = 1 To NPeeds
+                Dim Noise As Double = 0.0
+                Dim EffectE As Double = 0.0
+                Noise = NumDist(0.0, SDEnvir)
+                ' The genetic sum is shifted by CorrectGen and scaled by ScaleFTrait onto the
+                ' trait scale. MeanFPop and the environmental noise are then added.
+                EffectE = ((Phen_Peeds(i, j) + CorrectGen) * ScaleFTrait)
+                Noise = ValueNormDist(0, SDEnvir)
+                Phen_Peeds(i, j) = MeanFPop + EffectE + Noise
+                PhenSD(j) = Phen_Peeds(i, j)
+            Next j
+            Mean_Peeds(i) = arithMean(NPeeds, PhenSD)
+            Min_Peeds(i) = MinValue(NPeeds, PhenSD)
+            Max_Peeds(i) = MaxValue(NPeeds, PhenSD)
+            SD_Peeds(i) = StdDev(NPeeds, PhenSD)
+            Dim PhenOut As String = ""
+            PhenOut = Rep & vbTab & GenNo & vbTab & i & vbTab & genValue(i) & vbTab & Phenotype(i) & vbTab & Min_Peeds(i) & vbTab & Mean_Peeds(i) & vbTab & Max_Peeds(i) & vbTab & SD_Peeds(i)
+            ' The file is opened in append mode and closed for each individual, so rows from all
+            ' generations and replicates accumulate in PedigreeFile. The columns are Rep, GenNo,
+            ' individual, genValue, Phenotype, min, mean, max and SD of its progenies.
+            FileOpen(1, PedigreeFile, OpenMode.Append)
+            PrintLine(1, PhenOut)
+            FileClose(1)
+        Next i
+        ProgressBar2.Value = 1
+        Me.Label20.Text = ""
+    End Sub
+    ''' <summary>
+    ''' This picks causal loci greedily, largest share of genetic variance first, while the summed
+    ''' share stays below SnpHeri / Heritab. The locus whose share would reach or pass the target is
+    ''' not selected. For example, with SnpHeri 30, Heritab 60 and shares 0.4, 0.3, 0.2, 0.1, the
+    ''' target is 0.5. The first locus is selected (0.4), the next would make 0.7, so the loop stops
+    ''' with 1 locus.
+    ''' </summary>
+    Private Sub GeneMarkerSelection()
+        Dim Phen_w(NumParents, NumCausalLoci) As Double
+        Dim Phen_w_mean(NumParents) As Double
+        Dim Phen_w_var(NumCausalLoci) As Double
+        Dim w_1 As Double            '------------------------------------w_1
+        Dim w_2 As Double            '------------------------------------w_2
+        Dim num_cL1 As Integer       '------------------------------------num_cL
+        For w = 1 To NumParents
+            For c = 1 To NumCausalLoci
+                num_cL1 = Num_cL(c)
+                For a = 1 To 4
+                    If w_cL_P(w, c) = a Then
+                        Phen_w(w, c) = Phen_w(w, c) + EffectAllel(num_cL1, a)
+                    End If
+                    If m_cL_P(w, c) = a Then
+                        Phen_w(w, c) = Phen_w(w, c) + EffectAllel(num_cL1, a)
+                    End If
+                Next a
+                Phen_w_mean(w) = Phen_w_mean(w) + Phen_w(w, c)
+            Next c
+        Next w
+        For c = 1 To NumCausalLoci
+            Dim x(NumParents) As Double
+            For w = 1 To NumParents
+                x(w) = Phen_w(w, c)
+            Next
+            Phen_w_var(c) = StdDev(NumParents, x) ^ 2
+        Next c
+        Dim PhenSum As Double = 0
+        For c = 1 To NumCausalLoci
+            PhenSum = PhenSum + Phen_w_var(c)
+        Next c
+        ' After this, the per-locus shares sum to 1, so they compare directly with the ratio
+        ' PercNow.
+        For c = 1 To NumCausalLoci
+            Phen_w_var(c) = Phen_w_var(c) / PhenSum
+        Next c
+        Dim PercNow As Double
+        PercNow = SnpHeri / Heritab
+        For c = 1 To NumCausalLoci
+            ' The flags are cleared so that each call starts a fresh selection, which
+            ' SelectGenemarkers reads.
+            Selected_Causal_SNP(c) = 0 'none selected
+        Next c
+        Dim CountLoci As Integer = 0 'number of genemarkers analyzed
+        Dim Ac_Sum_Var As Double   'amount of  total varance in selected SNPs 
+        For j = 1 To NumCausalLoci
+            Dim VarMax As Double
+            Dim NumMax As Integer
+            VarMax = 0
+            For c = 1 To NumCausalLoci
+                If Selected_Causal_SNP(c) = 0 Then
+                    ' The comparison is strict, so on a tie the lower index wins, and a locus with
+                    ' a zero share is never picked.
+                    If Phen_w_var(c) > VarMax Then
+                        NumMax = c
+                        VarMax = Phen_w_var(c)
+                    End If
+                End If
+            Next
+            Ac_Sum_Var = Ac_Sum_Var + Phen_w_var(NumMax)
+            Dim Dum1 As Object = Ac_Sum_Var
+            If Ac_Sum_Var < PercNow Then
+                Selected_Causal_SNP(NumMax) = 1
+                CountLoci = CountLoci + 1
+            Else
+                Exit For
+            End If
+        Next j
+        MsgBox("Number of selected causal SNPs = " & CountLoci)
+    End Sub
+    ''' <summary>
+    ''' Each individual is scored by summing allele effects on both haplotypes, at the loci flagged
+    ''' in Selected_Causal_SNP only. The flags must be set by GeneMarkerSelection before this runs.
+    ''' </summary>
+    Private Sub SelectGenemarkers(GenNo As Integer)
+        Dim N_NewGen As Integer
+        If GenNo = 1 Then
+            N_NewGen = NumParents
+        Else
+            N_NewGen = NumInd
+        End If
+        ReDim Ind_GeneMarker_value(N_NewGen)
+        Dim num_cL1 As Integer       '------------------------------------num_cL
+        Dim w_1 As Integer           '------------------------------------w_1
+        Dim w_2 As Integer           '------------------------------------w_2
+        Dim m_1 As Integer           '------------------------------------m_1
+        Dim m_2 As Integer           '------------------------------------m_2
+        ' This copies the same parent genotypes as in TestPedigrees, so either routine can run
+        ' first in generation 1.
+        If GenNo = 1 Then '(re)create genotypes for all parents
+            ReDim w_cL(N_NewGen, NumCausalLoci)
+            ReDim m_cL(N_NewGen, NumCausalLoci)
+            For k = 1 To N_NewGen
+                For c = 1 To NumCausalLoci
+                    w_cL(k, c) = w_cL_P(k, c)
+                    m_cL(k, c) = m_cL_P(k, c)
+                Next c
+            Next k
+        End If
+        For i = 1 To N_NewGen
+            Ind_GeneMarker_value(i) = 0
+            For d = 1 To NumCausalLoci
+                num_cL1 = Num_cL(d)
+                If Selected_Causal_SNP(d) = 1 Then
+                    For a = 1 To 4
+                        If w_cL(i, d) = a Then
+                            Ind_GeneMarker_value(i) = Ind_GeneMarker_value(i) + EffectAllel(num_cL1, a)
+                        End If
+                        If m_cL(i, d) = a Then
+                            Ind_GeneMarker_value(i) = Ind_GeneMarker_value(i) + EffectAllel(num_cL1, a)
+                        End If
+                    Next a
+                End If
+            Next d
+        Next i
+    End Sub
+    ''' <summary>
+    ''' Segregate runs on the mother and father files before OutOffspring receives the same two
+    ''' files, and Counter counts one finished offspring call.
+    ''' </summary>
+    Private Sub DoOffspring()
+        Dim NoGen As Integer
+        Dim NoInd As Integer
+        Dim FileOut As String
+        Dim fileMother1 As String
+        Dim fileFather As String
+        NoGen = Me.NoGen
+        NoInd = Me.NoInd
+        FileOut = Dir_1
+        fileMother1 = Me.fileMother
+        fileFather = Me.fileFather
+        '-----------------------------------------------------
+        Segregate(fileMother1, fileFather)
+        OutOffspring(NoGen, NoInd, FileOut, fileMother1, fileFather)
+        '-----------------------------------------------------
+        Counter = Counter + 1
+    End Sub
+#Region "Subs"
+
+    ''' <summary>
+    ''' Each DoSeeds_n works on slot n only. It marks slot n as having delivered nothing before
+    ''' NewSeed starts on it, using parent Par1(n) and the current generation Ac_Gen.
+    ''' </summary>
+    Private Sub DoSeeds_1()
+        Deliverable_Th(1) = 0 'nothing was produced yet
+        NewSeed(1, Ac_Gen, Par1(1))
+    End Sub
+    Private Sub DoSeeds_2()
+        Deliverable_Th(2) = 0 'nothing was produced yet
+        NewSeed(2, Ac_Gen, Par1(2))
+    End Sub
+    Private Sub DoSeeds_3()
+        Deliverable_Th(3) = 0 'nothing was produced yet
+        NewSeed(3, Ac_Gen, Par1(3))
+    End Sub
+    Private Sub DoSeeds_4()
+        Deliverable_Th(4) = 0 'nothing was produced yet
+        NewSeed(4, Ac_Gen, Par1(4))
+    End Sub
+    Private Sub DoSeeds_5()
+        Deliverable_Th(5) = 0 'nothing was produced yet
+        NewSeed(5, Ac_Gen, Par1(5))
+    End Sub
+    Private Sub DoSeeds_6()
+        Deliverable_Th(6) = 0 'nothing was produced yet
+        NewSeed(6, Ac_Gen, Par1(6))
+    End Sub
+    Private Sub DoSeeds_7()
+        Deliverable_Th(7) = 0 'nothing was produced yet
+        NewSeed(7, Ac_Gen, Par1(7))
+    End Sub
+    Private Sub DoSeeds_8()
+        Deliverable_Th(8) = 0 'nothing was produced yet
+        NewSeed(8, Ac_Gen, Par1(8))
+    End Sub
+    Private Sub DoSeeds_9()
+        Deliverable_Th(9) = 0 'nothing was produced yet
+        NewSeed(9, Ac_Gen, Par1(9))
+    End Sub
+    Private Sub DoSeeds_10()
+        Deliverable_Th(10) = 0 'nothing was produced yet
+        NewSeed(10, Ac_Gen, Par1(10))
+    End Sub
+    Private Sub DoSeeds_11()
+        Deliverable_Th(11) = 0 'nothing was produced yet
+        NewSeed(11, Ac_Gen, Par1(11))
+    End Sub
+    Private Sub DoSeeds_12()
+        Deliverable_Th(12) = 0 'nothing was produced yet
+        NewSeed(12, Ac_Gen, Par1(12))
+    End Sub
+    Private Sub DoSeeds_13()
+        Deliverable_Th(13) = 0 'nothing was produced yet
+        NewSeed(13, Ac_Gen, Par1(13))
+    End Sub
+    Private Sub DoSeeds_14()
+        Deliverable_Th(14) = 0 'nothing was produced yet
+        NewSeed(14, Ac_Gen, Par1(14))
+    End Sub
+    Private Sub DoSeeds_15()
+        Deliverable_Th(15) = 0 'nothing was produced yet
+        NewSeed(15, Ac_Gen, Par1(15))
+    End Sub
+    Private Sub DoSeeds_16()
+        Deliverable_Th(16) = 0 'nothing was produced yet
+        NewSeed(16, Ac_Gen, Par1(16))
+    End Sub
+    Private Sub DoSeeds_17()
+        Deliverable_Th(17) = 0 'nothing was produced yet
+        NewSeed(17, Ac_Gen, Par1(17))
+    End Sub
+    Private Sub DoSeeds_18()
+        Deliverable_Th(18) = 0 'nothing was produced yet
+        NewSeed(18, Ac_Gen, Par1(18))
+    End Sub
+    Private Sub DoSeeds_19()
+        Deliverable_Th(19) = 0 'nothing was produced yet
+        NewSeed(19, Ac_Gen, Par1(19))
+    End Sub
+    Private Sub DoSeeds_20()
+        Deliverable_Th(20) = 0 'nothing was produced yet
+        NewSeed(20, Ac_Gen, Par1(20))
+    End Sub
+    Private Sub DoSeeds_21()
+        Deliverable_Th(21) = 0 'nothing was produced yet
+        NewSeed(21, Ac_Gen, Par1(21))
+    End Sub
+    Private Sub DoSeeds_22()
+        Deliverable_Th(22) = 0 'nothing was produced yet
+        NewSeed(22, Ac_Gen, Par1(22))
+    End Sub
+    Private Sub DoSeeds_23()
+        Deliverable_Th(23) = 0 'nothing was produced yet
+        NewSeed(23, Ac_Gen, Par1(23))
+    End Sub
+    Private Sub DoSeeds_24()
+        Deliverable_Th(24) = 0 'nothing was produced yet
+        NewSeed(24, Ac_Gen, Par1(24))
+    End Sub
+    Private Sub DoSeeds_25()
+        Deliverable_Th(25) = 0 'nothing was produced yet
+        NewSeed(25, Ac_Gen, Par1(25))
+    End Sub
+    Private Sub DoSeeds_26()
+        Deliverable_Th(26) = 0 'nothing was produced yet
+        NewSeed(26, Ac_Gen, Par1(26))
+    End Sub
+    Private Sub DoSeeds_27()
+        Deliverable_Th(27) = 0 'nothing was produced yet
+        NewSeed(27, Ac_Gen, Par1(27))
+    End Sub
+    Private Sub DoSeeds_28()
+        Deliverable_Th(28) = 0 'nothing was produced yet
+        NewSeed(28, Ac_Gen, Par1(28))
+    End Sub
+    Private Sub DoSeeds_29()
+        Deliverable_Th(29) = 0 'nothing was produced yet
+        NewSeed(29, Ac_Gen, Par1(29))
+    End Sub
+    Private Sub DoSeeds_30()
+        Deliverable_Th(30) = 0 'nothing was produced yet
+        NewSeed(30, Ac_Gen, Par1(30))
+    End Sub
+    Private Sub DoSeeds_31()
+        Deliverable_Th(31) = 0 'nothing was produced yet
+        NewSeed(31, Ac_Gen, Par1(31))
+    End Sub
+    Private Sub DoSeeds_32()
+        Deliverable_Th(32) = 0 'nothing was produced yet
+        NewSeed(32, Ac_Gen, Par1(32))
+    End Sub
+    Private Sub DoSeeds_33()
+        Deliverable_Th(33) = 0 'nothing was produced yet
+        NewSeed(33, Ac_Gen, Par1(33))
+    End Sub
+    Private Sub DoSeeds_34()
+        Deliverable_Th(34) = 0 'nothing was produced yet
+        NewSeed(34, Ac_Gen, Par1(34))
+    End Sub
+    Private Sub DoSeeds_35()
+        Deliverable_Th(35) = 0 'nothing was produced yet
+        NewSeed(35, Ac_Gen, Par1(35))
+    End Sub
+    Private Sub DoSeeds_36()
+        Deliverable_Th(36) = 0 'nothing was produced yet
+        NewSeed(36, Ac_Gen, Par1(36))
+    End Sub
+    Private Sub DoSeeds_37()
+        Deliverable_Th(37) = 0 'nothing was produced yet
+        NewSeed(37, Ac_Gen, Par1(37))
+    End Sub
+    Private Sub DoSeeds_38()
+        Deliverable_Th(38) = 0 'nothing was produced yet
+        NewSeed(38, Ac_Gen, Par1(38))
+    End Sub
+#End Region
+End Class
