@@ -11,6 +11,16 @@ Partial Public Class frmSim
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents TextBox22 As System.Windows.Forms.TextBox
 
+    Dim Par1(38) As Integer 'offspring number worked on by each DoSeeds slot
+    Dim Ac_Gen As Integer 'generation being made
+    Dim Phen_Peeds(,) As Double
+    Dim Mean_Peeds() As Double, Min_Peeds() As Double, Max_Peeds() As Double, SD_Peeds() As Double
+    Dim Counter As Integer
+    Dim GenGain As Single
+    Dim MeanNew As Double
+    Dim NoGen As Integer, NoInd As Integer
+    Dim fileMother As String, fileFather As String
+
     Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Enter
 
     End Sub

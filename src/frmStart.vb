@@ -194,7 +194,7 @@ Public Class frmStart
                 ReDim genValue_P(NumParents)
                 ReDim genValue(NumParents)
                 ReDim Phenotype_P(NumParents)
-                ReDim Phenotype(NumParents)
+                ReDim Module1.Phenotype(NumParents)
                 ReDim w_cL_P(NumParents, NumCausalLoci)
                 ReDim m_cL_P(NumParents, NumCausalLoci)
                 ReDim Num_cL(NumCausalLoci)
@@ -226,7 +226,7 @@ Public Class frmStart
                 If readDigital = 1 Then
                     NumPar = NumPar + 1
                     Phenotype_P(NumPar) = CDbl(str)
-                    Phenotype(NumPar) = Phenotype_P(NumPar)
+                    Module1.Phenotype(NumPar) = Phenotype_P(NumPar)
                     readDigital = 0
                 End If
             End If

@@ -1,0 +1,3 @@
+Public Class frmArchitecture
+
+End Class

@@ -1,0 +1,3 @@
+Public Class frmChromAlleles
+
+End Class

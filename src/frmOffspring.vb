@@ -1,0 +1,3 @@
+Public Class frmOffspring
+
+End Class

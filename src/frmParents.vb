@@ -1,0 +1,3 @@
+Public Class frmParents
+
+End Class
