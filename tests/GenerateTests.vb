@@ -19,6 +19,16 @@ Public Class GenerateTests
         End Using
     End Sub
 
+    ''' <summary>Genetic Architecture of Trait on the current genome, normal effects.</summary>
+    Public Shared Sub MakeArchitecture(nCausal As Integer, rarePercent As Integer)
+        NamTrait = ""
+        Using f As New frmArchitecture
+            f.Show()
+            f.TextBox5.Text = nCausal : f.TextBox9.Text = rarePercent
+            f.Button1.PerformClick()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Chromosomes_and_alleles_writes_the_genome_that_ReadGenome_reads()
         MakeGenome(100, 100, 100)
@@ -59,5 +69,47 @@ Public Class GenerateTests
             Assert.True(f.Visible)
         End Using
         Assert.False(File.Exists(NameGenomeFile))
+    End Sub
+
+    <Fact>
+    Public Sub Architecture_writes_the_causal_loci_that_ReadArchitecture_reads()
+        MakeGenome(200, 100, 50)
+        MakeArchitecture(10, 50)
+        Assert.True(SnpScan.My.MyProject.Forms.frmStart.ParentsToolStripMenuItem.Enabled)
+        Dim rows = File.ReadAllLines(FileArchitecture).Skip(1).Select(Function(r) r.Split(CChar(vbTab))).ToArray()
+        Assert.Equal(10, rows.Length)
+        Dim loci = rows.Select(Function(r) CInt(r(0))).ToArray()
+        Assert.Equal(loci.OrderBy(Function(x) x), loci)
+        ReDim selectedLocus(0)
+        Using s As New frmStart
+            CallPrivate(s, "ReadArchitecture", FileArchitecture)
+        End Using
+        Dim rareLoci = 0
+        For Each l In loci
+            Assert.Equal(1, selectedLocus(l))
+            Dim effects = Enumerable.Range(1, 4).Where(Function(a) EffectAllel(l, a) <> 0).ToArray()
+            Assert.Single(effects)
+            Dim p = CDbl(Choose(effects(0), FreAllel_A(l), FreAllel_C(l), FreAllel_G(l), FreAllel_T(l)))
+            Assert.Equal(p, FreEffectAllel(l), 6)
+            If p <= 0.05 Then rareLoci += 1
+        Next
+        Assert.Equal(5, rareLoci)
+        Assert.Equal(1.0, loci.Sum(Function(l) R2Max(l)), 6)
+    End Sub
+
+    <Fact>
+    Public Sub Architecture_refuses_bad_input()
+        MakeGenome(20, 100, 0)
+        FileArchitecture = ""
+        Using f As New frmArchitecture
+            f.Show()
+            For Each bad In {({"", "5", "50"}), ({"T", "21", "50"}), ({"T", "0", "50"}), ({"T", "5", "120"})}
+                f.TextBox1.Text = bad(0) : f.TextBox5.Text = bad(1) : f.TextBox4.Text = bad(2)
+                Dim t = Answer(Nothing)
+                f.Button1.PerformClick()
+                Assert.False(t.Enabled)
+            Next
+        End Using
+        Assert.Equal("", FileArchitecture)
     End Sub
 End Class
