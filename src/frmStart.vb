@@ -723,7 +723,7 @@ L0:
             Next
             Label1.Text = Part & " of " & NumParts & ": Create Hapmap-file: prepare rows for loci"
             ProgressBar1.Value = 1
-            ProgressBar1.Maximum = Loci_L2(Part) - Loci_L1(Part)
+            ProgressBar1.Maximum = Loci_L2(Part) - Loci_L1(Part) + 1
             Application.DoEvents()
 
 
@@ -916,7 +916,7 @@ L0:
             ' 1000 passes. Application.DoEvents keeps the window responsive while the workers run.
             actualLocus = 0
             Dim Count1 As Integer = 0
-            Do While actualLocus < Loci_L2(Part) - Loci_L1(Part)
+            Do While actualLocus < Loci_L2(Part) - Loci_L1(Part) + 1
                 actualLocus = 0
                 Count1 = Count1 + 1
                 For h = 1 To NumTh
@@ -1557,7 +1557,7 @@ L0:
             Next
             Label1.Text = Part & " of " & NumParts & ": Create Hapmap-file: prepare rows for loci"
             ProgressBar1.Value = 1
-            ProgressBar1.Maximum = Loci_L2(Part) - Loci_L1(Part)
+            ProgressBar1.Maximum = Loci_L2(Part) - Loci_L1(Part) + 1
             Application.DoEvents()
 
 
@@ -1739,7 +1739,7 @@ L0:
             End If
             actualLocus = 0
             Dim Count1 As Integer = 0
-            Do While actualLocus < Loci_L2(Part) - Loci_L1(Part)
+            Do While actualLocus < Loci_L2(Part) - Loci_L1(Part) + 1
                 actualLocus = 0
                 Count1 = Count1 + 1
                 For h = 1 To NumTh

@@ -15,10 +15,12 @@ Module Helpers
                                 For Each f As Form In Application.OpenForms
                                     If Not f.Modal OrElse queue.Count = 0 Then Continue For
                                     Dim a As String = queue.Dequeue()
-                                    Dim ok As Button = Nothing, cancel As Button = Nothing
+                                    Dim ok = TryCast(f.AcceptButton, Button), cancel As Button = Nothing
                                     For Each c As Control In AllControls(f)
-                                        If TypeOf c Is TextBox AndAlso a IsNot Nothing Then c.Text = a
-                                        If TypeOf c Is Button AndAlso CType(c, Button).DialogResult = DialogResult.OK Then ok = c
+                                        ' A file dialog takes the name in its editable ComboBox.
+                                        Dim editable = TypeOf c Is TextBox OrElse (TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
+                                        If editable AndAlso a IsNot Nothing Then c.Text = a
+                                        If ok Is Nothing AndAlso TypeOf c Is Button AndAlso CType(c, Button).DialogResult = DialogResult.OK Then ok = c
                                         If TypeOf c Is Button AndAlso CType(c, Button).DialogResult = DialogResult.Cancel Then cancel = c
                                     Next
                                     If a Is Nothing AndAlso cancel IsNot Nothing Then cancel.PerformClick() Else If ok IsNot Nothing Then ok.PerformClick() Else f.Close()
