@@ -417,7 +417,7 @@ Partial Public Class frmSim
 
                 ' Each row is the individual number followed by three fields per causal locus, so
                 ' NumCausalLoci = 2 gives 7 tab-separated fields.
-                row = row & vbTab & Num_cL(k) & vbTab & w_cL(i, k) & vbTab & w_cL(i, k)
+                row = row & vbTab & Num_cL(k) & vbTab & w_cL(i, k) & vbTab & m_cL(i, k)
 
             Next k
 

@@ -29,7 +29,7 @@ Partial Public Class frmSim
     ''' NumGen or NumRep being 0 is taken to mean no run settings exist yet, so the defaults below
     ''' are loaded.
     ''' </summary>
-    Private Sub frmSim_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub frmSim_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         Me.Button2.Visible = False
         Me.ProgressBar2.Visible = False
@@ -495,6 +495,169 @@ Partial Public Class frmSim
         '-----------------------------------------------------
         Counter = Counter + 1
     End Sub
+    ''' <summary>
+    ''' Runs the breeding simulation: per replicate, starting from the parents, each generation
+    ''' scores the current population with the chosen method, selects the w and m parents, mates
+    ''' them at random and makes NumInd offspring in F&lt;generation&gt; through NewSeed.
+    ''' </summary>
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        If NumGen <= 0 Or NumInd <= 0 Or PercSelected_w < 1 Or PercSelected_w > 100 Or PercSelected_m < 1 Or PercSelected_m > 100 Then
+            MsgBox("Generations and individuals must be > 0, the percentages selected between 1 and 100 !")
+            Exit Sub
+        End If
+        FileSelectionRecord = ProjectDir & "\main\Selection_record.txt"
+        FileAlleleE = ProjectDir & "\main\Allele_frequencies.txt"
+        PedigreeFile = ProjectDir & "\main\Pedigree_test.txt"
+        FileOpen(1, FileSelectionRecord, OpenMode.Output)
+        PrintLine(1, "Rep" & vbTab & "Generation" & vbTab & "Mean" & vbTab & "SD" & vbTab & "Min" & vbTab & "Max" & vbTab & "MeanGenValue" & vbTab & "Heterozygosity" & vbTab & "Accuracy")
+        FileClose(1)
+        FileOpen(1, FileAlleleE, OpenMode.Output)
+        PrintLine(1, "Rep" & vbTab & "Generation" & vbTab & "Frequencies of the effect alleles at the causal loci")
+        FileClose(1)
+        If opt_Select_Ind = 3 Then
+            ReDim Selected_Causal_SNP(NumCausalLoci)
+            GeneMarkerSelection()
+        End If
+        Dim seeds() As Threading.ThreadStart = {AddressOf DoSeeds_1, AddressOf DoSeeds_2, AddressOf DoSeeds_3, AddressOf DoSeeds_4, AddressOf DoSeeds_5, AddressOf DoSeeds_6, AddressOf DoSeeds_7, AddressOf DoSeeds_8, AddressOf DoSeeds_9, AddressOf DoSeeds_10,
+            AddressOf DoSeeds_11, AddressOf DoSeeds_12, AddressOf DoSeeds_13, AddressOf DoSeeds_14, AddressOf DoSeeds_15, AddressOf DoSeeds_16, AddressOf DoSeeds_17, AddressOf DoSeeds_18, AddressOf DoSeeds_19, AddressOf DoSeeds_20,
+            AddressOf DoSeeds_21, AddressOf DoSeeds_22, AddressOf DoSeeds_23, AddressOf DoSeeds_24, AddressOf DoSeeds_25, AddressOf DoSeeds_26, AddressOf DoSeeds_27, AddressOf DoSeeds_28, AddressOf DoSeeds_29, AddressOf DoSeeds_30,
+            AddressOf DoSeeds_31, AddressOf DoSeeds_32, AddressOf DoSeeds_33, AddressOf DoSeeds_34, AddressOf DoSeeds_35, AddressOf DoSeeds_36, AddressOf DoSeeds_37, AddressOf DoSeeds_38}
+        ' The same worker count as the other multi-threaded parts: ProcessorCount - 2, kept in 1..38.
+        Dim NumTh As Integer = Math.Max(1, Math.Min(38, Environment.ProcessorCount - 2))
+        ReDim P1_G(NumTh), P2_G(NumTh), Deliverable_Th(NumTh)
+        ReDim F_An_w(NumInd, Math.Max(NumGen, 100)), F_An_m(NumInd, Math.Max(NumGen, 100))
+        ProgressBar2.Visible = True
+        Label20.Visible = True
+        For Rep = 1 To NumRep
+            ReDim FreqAllel_Gen(NumGen, NumCausalLoci), Het(NumGen)
+            Dim N As Integer = NumParents
+            ReDim genValue(N), Module1.Phenotype(N)
+            Dim files(N) As String 'genotype files of the current population
+            For k As Integer = 1 To N
+                genValue(k) = genValue_P(k)
+                Module1.Phenotype(k) = Phenotype_P(k)
+                files(k) = ProjectDir & "\Parents\P_" & k & ".txt"
+            Next
+            For Ac_Gen = 1 To NumGen
+                ' 1. The criterion of every individual of the current population.
+                Dim crit(N) As Double
+                Dim selecting As Boolean = Not (opt_Select_Ind = 5 Or optNoSelection = 1 Or optDirSelect = 0 Or Ac_Gen > NumGenSelect)
+                If selecting Then
+                    If opt_Select_Ind = 1 Then crit = Module1.Phenotype.Clone()
+                    If opt_Select_Ind = 2 Then
+                        TestPedigrees(Ac_Gen)
+                        crit = Mean_Peeds
+                    End If
+                    If opt_Select_Ind = 3 Then
+                        SelectGenemarkers(Ac_Gen)
+                        crit = Ind_GeneMarker_value
+                    End If
+                    If opt_Select_Ind = 4 Then
+                        If Ac_Gen = 1 Then Estimate_GenValues_parents()
+                        crit = If(Ac_Gen = 1, Estimated_Gen_Value_Parents, Estimated_Gen_Value_Offspring).Clone()
+                    End If
+                    If opt_Select_Ind = 6 Then
+                        gBLUP(Ac_Gen)
+                        crit = BlupValue
+                    End If
+                End If
+                ' 2. Selection: the best PercSelected_w / PercSelected_m percent, in the chosen direction.
+                Dim wPar As New List(Of Integer), mPar As New List(Of Integer)
+                Dim key(N) As Double
+                Dim mean As Double = arithMean(N, crit)
+                For k As Integer = 1 To N
+                    key(k) = crit(k)
+                    If optDirSelect = 2 Then key(k) = -crit(k)
+                    If optDirSelect = 3 Then key(k) = -Math.Abs(crit(k) - mean)
+                Next
+                SortPhenotypes(N, key)
+                For k As Integer = 1 To N
+                    If Not selecting Or rankInd(k) > N - Math.Max(1, CInt(N * PercSelected_w / 100)) Then wPar.Add(k)
+                    If Not selecting Or rankInd(k) > N - Math.Max(1, CInt(N * PercSelected_m / 100)) Then mPar.Add(k)
+                Next
+                ' 3. Random mating of the selected parents.
+                ReDim File_W(NumInd), File_M(NumInd)
+                Randomize()
+                For j As Integer = 1 To NumInd
+                    F_An_w(j, Ac_Gen) = wPar(CInt(Int(Rnd() * wPar.Count)))
+                    F_An_m(j, Ac_Gen) = mPar(CInt(Int(Rnd() * mPar.Count)))
+                    File_W(j) = files(F_An_w(j, Ac_Gen))
+                    File_M(j) = files(F_An_m(j, Ac_Gen))
+                Next
+                ' 4. The offspring, NumTh at a time, each worker on its own slot and file number.
+                Dir_1 = ProjectDir & "\F" & Ac_Gen & "\"
+                My.Computer.FileSystem.CreateDirectory(Dir_1)
+                ReDim genValue(NumInd), w_cL(NumInd, NumCausalLoci), m_cL(NumInd, NumCausalLoci)
+                ReDim SL_Effects(NumInd, NumCausalLoci), Estimated_Gen_Value_Offspring(NumInd)
+                Label20.Text = "Generation " & Ac_Gen & ": offspring"
+                ProgressBar2.Minimum = 0
+                ProgressBar2.Maximum = NumInd
+                Dim j1 As Integer = 1
+                Do While j1 <= NumInd
+                    Dim th As New List(Of Threading.Thread)
+                    For a As Integer = 1 To Math.Min(NumTh, NumInd - j1 + 1)
+                        Par1(a) = j1 + a - 1
+                        P1_G(a) = GenotypeText(File_W(Par1(a)))
+                        P2_G(a) = GenotypeText(File_M(Par1(a)))
+                        th.Add(New Threading.Thread(seeds(a - 1)))
+                        th(a - 1).Start()
+                    Next
+                    Do While th.Exists(Function(t) t.IsAlive)
+                        Application.DoEvents()
+                    Loop
+                    j1 += th.Count
+                    ProgressBar2.Value = j1 - 1
+                Loop
+                ' 5. Phenotypes of the offspring, by the rule TestPedigrees uses.
+                ReDim Module1.Phenotype(NumInd)
+                For j As Integer = 1 To NumInd
+                    Module1.Phenotype(j) = MeanFPop + (genValue(j) + CorrectGen) * ScaleFTrait + ValueNormDist(0, SDEnvir)
+                Next
+                N = NumInd
+                ReDim files(N)
+                For k As Integer = 1 To N
+                    files(k) = Dir_1 & "F" & Ac_Gen & "_" & k & ".txt"
+                Next
+                ' 6. The record of this generation.
+                Dim mPhen As Double = arithMean(N, Module1.Phenotype)
+                GenGain = CSng(mPhen - MeanNew)
+                Dim row As String = Rep & vbTab & Ac_Gen & vbTab & mPhen & vbTab & StdDev(N, Module1.Phenotype) & vbTab & MinValue(N, Module1.Phenotype) & vbTab & MaxValue(N, Module1.Phenotype) & vbTab & arithMean(N, genValue) & vbTab & Het(Ac_Gen) / NumInd & vbTab & Accuracy
+                FileOpen(1, FileSelectionRecord, OpenMode.Append)
+                PrintLine(1, row)
+                FileClose(1)
+                row = Rep & vbTab & Ac_Gen
+                For c As Integer = 1 To NumCausalLoci
+                    row = row & vbTab & FreqAllel_Gen(Ac_Gen, c) / (2 * NumInd)
+                Next
+                FileOpen(1, FileAlleleE, OpenMode.Append)
+                PrintLine(1, row)
+                FileClose(1)
+                Me.TextBox11.Text = "F" & Ac_Gen
+                Me.TextBox12.Text = Math.Round(MinValue(N, Module1.Phenotype), 2, MidpointRounding.AwayFromZero)
+                Me.TextBox13.Text = Math.Round(mPhen, 2, MidpointRounding.AwayFromZero)
+                Me.TextBox14.Text = Math.Round(MaxValue(N, Module1.Phenotype), 2, MidpointRounding.AwayFromZero)
+                Me.TextBox15.Text = Math.Round(StdDev(N, Module1.Phenotype), 2, MidpointRounding.AwayFromZero)
+                Me.TextBox16.Text = Math.Round(GenGain, 2, MidpointRounding.AwayFromZero)
+                Application.DoEvents()
+            Next Ac_Gen
+        Next Rep
+        Label20.Text = ""
+        ProgressBar2.Visible = False
+        Button2.Visible = True
+        Call SaveLog()
+        frmStart.SaveOffspringAsHapmapfileToolStripMenuItem.Enabled = True
+        frmStart.AnalyseToolStripMenuItem.Enabled = True
+    End Sub
+
+    ''' <summary>The genotype lines of an individual's file after its two header lines.</summary>
+    Private Function GenotypeText(file As String) As String
+        Dim sr As New IO.StreamReader(file)
+        sr.ReadLine()
+        sr.ReadLine()
+        GenotypeText = sr.ReadToEnd()
+        sr.Close()
+    End Function
+
 #Region "Subs"
 
     ''' <summary>

@@ -1429,7 +1429,7 @@ L0:
         Dim G As String
         Dim A As String
         Dim N As String
-        For k = 1 To NumParents
+        For k = 1 To UBound(stGenotype)
             G = stGenotype(k)(iniG)
             A = stGenotype(k)(iniA)
             N = ""
