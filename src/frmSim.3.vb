@@ -591,12 +591,13 @@ Partial Public Class frmSim
             Application.DoEvents()
 
             ' Blocks until R creates output.txt. countDel starts at 1, so the first time the file
-            ' is seen ends the loop.
+            ' is seen ends the loop; R is then waited for, since it may still be writing the file.
             Do While countDel > 0
                 If IO.File.Exists(filename) = True Then
                     countDel = countDel - 1
                 End If
             Loop
+            R_p.WaitForExit()
 
             Label20.Text = "gBLUP - reading predicted breeding values!"
             Label20.Visible = True

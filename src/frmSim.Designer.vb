@@ -364,6 +364,7 @@ Partial Class frmSim
         Me.TextBox22.Location = New System.Drawing.Point(110, 123)
         Me.TextBox22.Name = "TextBox22"
         Me.TextBox22.Size = New System.Drawing.Size(170, 20)
+        Me.TextBox22.Text = "Rscript"
         '
         'Label12
         '

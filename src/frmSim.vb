@@ -518,6 +518,31 @@ Partial Public Class frmSim
             ReDim Selected_Causal_SNP(NumCausalLoci)
             GeneMarkerSelection()
         End If
+        If opt_Select_Ind = 6 Then
+            Path_R_Script = TextBox22.Text
+            ' R is started in this folder, so it takes the system's separator (Mono maps no working directory).
+            Path_R_Dir = IO.Path.Combine(ProjectDir, "R") & IO.Path.DirectorySeparatorChar
+            My.Computer.FileSystem.CreateDirectory(Path_R_Dir)
+            ' N_SNPs_GS loci spread over the genome, without the causal loci where CheckBox11 says so;
+            ' R_Allel holds the code of each one's most frequent allele.
+            Dim cand As New List(Of Integer)
+            For l As Integer = 1 To NumLoci
+                If Not (optCausalExluded = 1 And selectedLocus(l) = 1) Then cand.Add(l)
+            Next
+            N_SNPs_GS = Math.Min(N_SNPs_GS, cand.Count)
+            ReDim SNPselectedgBLUP(NumLoci), R_Allel(N_SNPs_GS)
+            For k As Integer = 0 To N_SNPs_GS - 1
+                SNPselectedgBLUP(cand(CInt(Int(k * cand.Count / N_SNPs_GS)))) = 1
+            Next
+            Dim s As Integer = 0
+            For l As Integer = 1 To NumLoci
+                If SNPselectedgBLUP(l) = 1 Then
+                    Dim fre() As Decimal = {FreAllel_A(l), FreAllel_C(l), FreAllel_G(l), FreAllel_T(l)}
+                    R_Allel(s) = Array.IndexOf(fre, fre.Max()) + 1
+                    s += 1
+                End If
+            Next
+        End If
         Dim seeds() As Threading.ThreadStart = {AddressOf DoSeeds_1, AddressOf DoSeeds_2, AddressOf DoSeeds_3, AddressOf DoSeeds_4, AddressOf DoSeeds_5, AddressOf DoSeeds_6, AddressOf DoSeeds_7, AddressOf DoSeeds_8, AddressOf DoSeeds_9, AddressOf DoSeeds_10,
             AddressOf DoSeeds_11, AddressOf DoSeeds_12, AddressOf DoSeeds_13, AddressOf DoSeeds_14, AddressOf DoSeeds_15, AddressOf DoSeeds_16, AddressOf DoSeeds_17, AddressOf DoSeeds_18, AddressOf DoSeeds_19, AddressOf DoSeeds_20,
             AddressOf DoSeeds_21, AddressOf DoSeeds_22, AddressOf DoSeeds_23, AddressOf DoSeeds_24, AddressOf DoSeeds_25, AddressOf DoSeeds_26, AddressOf DoSeeds_27, AddressOf DoSeeds_28, AddressOf DoSeeds_29, AddressOf DoSeeds_30,
@@ -557,6 +582,7 @@ Partial Public Class frmSim
                         crit = If(Ac_Gen = 1, Estimated_Gen_Value_Parents, Estimated_Gen_Value_Offspring).Clone()
                     End If
                     If opt_Select_Ind = 6 Then
+                        N_Pop2 = N
                         gBLUP(Ac_Gen)
                         crit = BlupValue
                     End If
@@ -588,7 +614,7 @@ Partial Public Class frmSim
                 Dir_1 = ProjectDir & "\F" & Ac_Gen & "\"
                 My.Computer.FileSystem.CreateDirectory(Dir_1)
                 ReDim genValue(NumInd), w_cL(NumInd, NumCausalLoci), m_cL(NumInd, NumCausalLoci)
-                ReDim SL_Effects(NumInd, NumCausalLoci), Estimated_Gen_Value_Offspring(NumInd)
+                ReDim SL_Effects(NumInd, NumCausalLoci), Estimated_Gen_Value_Offspring(NumInd), Genotypes_Pop2(NumInd)
                 Label20.Text = "Generation " & Ac_Gen & ": offspring"
                 ProgressBar2.Minimum = 0
                 ProgressBar2.Maximum = NumInd
@@ -613,6 +639,7 @@ Partial Public Class frmSim
                 For j As Integer = 1 To NumInd
                     Module1.Phenotype(j) = MeanFPop + (genValue(j) + CorrectGen) * ScaleFTrait + ValueNormDist(0, SDEnvir)
                 Next
+                Phenotypes_Pop2 = Module1.Phenotype.Clone()
                 N = NumInd
                 ReDim files(N)
                 For k As Integer = 1 To N
