@@ -100,7 +100,7 @@ Public Class GwasTests
             Assert.False(t.Enabled)
             Assert.Equal(1.0, CDbl(g.TextBox7.Text))
             Assert.Equal(1.0, CDbl(g.TextBox11.Text))
-            Assert.True(CDbl(g.TextBox8.Text) < 1)
+            Assert.InRange(CDbl(g.TextBox8.Text), -1.0, 1.0)
             Assert.Equal("Parents", g.TextBox12.Text)
             Assert.Equal(1 + 5 * 4, File.ReadAllLines(ProjectDir & "/main/out_estimated_allele_effects.csv").Length)
             Dim values = File.ReadAllLines(ProjectDir & "/main/out_genetic_values.csv").Skip(1).Select(Function(r) r.Split(CChar(vbTab))).ToArray()
