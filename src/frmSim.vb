@@ -564,6 +564,7 @@ Partial Public Class frmSim
                 files(k) = ProjectDir & "\Parents\P_" & k & ".txt"
             Next
             For Ac_Gen = 1 To NumGen
+                Accuracy = 0 'only a generation that runs gBLUP records an accuracy
                 ' 1. The criterion of every individual of the current population.
                 Dim crit(N) As Double
                 Dim selecting As Boolean = Not (opt_Select_Ind = 5 Or optNoSelection = 1 Or optDirSelect = 0 Or Ac_Gen > NumGenSelect)
