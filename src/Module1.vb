@@ -396,10 +396,10 @@ Module Module1
         'The parent population has a mean of meanin and a standard deviation of sdin
         'The result is a double precision number
 
+        Randomize()               ' Initializes the Random Number Gen.
         While (1)
             Dim r1, r2, prob, polar, num1, num2, t As Double
             t = 4 * Math.Atan(1)      ' Pi
-            Randomize()               ' Initializes the Random Number Gen.
             r1 = 2 * Rnd() - 1        ' Gets from -1 to 1
             r2 = 2 * Rnd() - 1        ' Gets from -1 to 1
             prob = r1 ^ 2 + r2 ^ 2     ' r1 squared plus r2 squared
@@ -416,7 +416,7 @@ Module Module1
     ''' <summary>
     ''' Population form, dividing by NN rather than NN - 1.
     ''' </summary>
-    Public Sub Mean_SD(ByVal NN As Integer, ByVal Values() As Double, ByVal Mean1 As Double, ByVal SD1 As Double)
+    Public Sub Mean_SD(ByVal NN As Integer, ByVal Values() As Double, ByRef Mean1 As Double, ByRef SD1 As Double)
         Dim i As Integer
         Mean1 = 0
         SD1 = 0

@@ -87,6 +87,8 @@ Public Class frmGWAS
 
         Else
             read_ok = 0
+            ' A conversion error in a statistics file jumps to Format_Error with read_ok still 0.
+            On Error GoTo Format_Error
             ' Indexed by locus number 1 to NumLoci; a 1 marks a significant locus.
             ReDim IdentifiedLocus(0 To NumLoci)
             ProgressBar1.Minimum = 0
@@ -177,6 +179,8 @@ Public Class frmGWAS
 
                                 ' This is a linear search by name that stops at the first equal
                                 ' name. Each significant marker costs up to NumLoci comparisons.
+                                ' A name that is not found gives slot 0, a false positive.
+                                select_SNP = 0
                                 For z = 1 To NumLoci
                                     If NamLocus(z) = ID_loc Then
                                         select_SNP = z
@@ -300,9 +304,10 @@ Public Class frmGWAS
                             Next
 
                             ' The MLM test uses the additive p-value in column 10. A value of
-                            ' exactly 0 is never treated as significant.
-                            If PvalAdd <> 0 And PvalAdd < isP_val Then
+                            ' exactly 0 is never treated as significant, nor is a "None" row.
+                            If ID_loc <> "None" And PvalAdd <> 0 And PvalAdd < isP_val Then
 
+                                select_SNP = 0
                                 For z = 1 To NumLoci
                                     If NamLocus(z) = ID_loc Then
                                         select_SNP = z
@@ -350,11 +355,12 @@ Public Class frmGWAS
             ' The raw count of true positives is shown before it is turned into a proportion.
             TextBox10.Text = prop_true_pos
             ' For example, 7 true positives out of 10 significant SNPs gives 0.7.
-            prop_true_pos = prop_true_pos / N_Ident_Loci
+            ' With no significant SNP both proportions stay 0.
+            If N_Ident_Loci > 0 Then prop_true_pos = prop_true_pos / N_Ident_Loci
             prop_true_pos = Math.Round(prop_true_pos, 3, MidpointRounding.AwayFromZero)
             ' The false proportion is taken from the already rounded true proportion, so the two
             ' shown values always add up to 1.
-            prop_false_pos = 1 - prop_true_pos
+            If N_Ident_Loci > 0 Then prop_false_pos = 1 - prop_true_pos
 
             TextBox2.Text = N_Ident_Loci
             TextBox3.Text = prop_true_pos
@@ -376,7 +382,7 @@ Public Class frmGWAS
             End If
 
             read_ok = 1
-
+Format_Error:
             If read_ok = 0 Then
                 MsgBox("There was a problem with the format / compatibility of the file!")
             End If
@@ -409,6 +415,7 @@ Public Class frmGWAS
         Dim result As DialogResult
         Dim dlg As OpenFileDialog = New OpenFileDialog
         result = dlg.ShowDialog()
+        If dlg.FileName = "" Then Exit Sub
         File_Tassel_GLM_effects = dlg.FileName
         ' A GLM effects file goes with GLM statistics, so both MLM paths are cleared.
         File_Tassel_MLM_effects = ""
@@ -700,7 +707,7 @@ Public Class frmGWAS
             ' Both output files in ProjectDir\main are overwritten on each run.
             File_estimate = ProjectDir & "\main\out_estimated_allele_effects.csv"
             FileOpen(2, File_estimate, OpenMode.Output)
-            line = "No,ID,LocusName,Allele,Sim_effect,Estimated_effect,true_positive"
+            line = "No" & vbTab & "ID" & vbTab & "LocusName" & vbTab & "Allele" & vbTab & "Sim_effect" & vbTab & "Estimated_effect" & vbTab & "true_positive"
             PrintLine(2, line)
             Dim IndentSNP_effect(0 To N_Ident_Loci * 4) As Double
             Dim EffectSNP_effect(0 To N_Ident_Loci * 4) As Double
@@ -759,7 +766,7 @@ Public Class frmGWAS
                         If j = 3 Then IndentAllel_sel_true = "G"
                         If j = 4 Then IndentAllel_sel_true = "T"
                         line = NumCorrect_True_Pos_loci & vbTab & Significant_loc & vbTab & NamLocus(Significant_loc) & vbTab & IndentAllel_sel_true & vbTab & IndentSNP(i, j) _
-                               & vbTab & EffectSNP(i, j)
+                               & vbTab & EffectSNP(i, j) & vbTab & Correct_Ident_loci(i)
                         PrintLine(2, line)
                     Next
                 End If
@@ -780,7 +787,7 @@ Public Class frmGWAS
         Dim GenvalDiff, GenvalDiff_all, GenvalDiff_sel As Double
         File_genvalues = ProjectDir & "\main\out_genetic_values.csv"
         FileOpen(2, File_genvalues, OpenMode.Output)
-        line = "No,GenvalueSimulated,GenvalueEsitmated_all_SNPs,GenvaluesEstimated_true_positive_SNPs"
+        line = "No" & vbTab & "GenvalueSimulated" & vbTab & "GenvalueEsitmated_all_SNPs" & vbTab & "GenvaluesEstimated_true_positive_SNPs"
         PrintLine(2, line)
         n = NumParents
 
@@ -913,6 +920,7 @@ Public Class frmGWAS
 
 Retour:
         If ok = 0 Then
+            FileClose(1, 2)
             MsgBox("There was a problem with the format / compatibility of the file!")
 
         End If
@@ -935,6 +943,7 @@ Retour:
         Dim result As DialogResult
         Dim dlg As OpenFileDialog = New OpenFileDialog
         result = dlg.ShowDialog()
+        If dlg.FileName = "" Then Exit Sub
         File_Tassel_MLM_effects = dlg.FileName
         ' An MLM effects file goes with MLM statistics, so both GLM paths are cleared.
         File_Tassel_GLM_effects = ""

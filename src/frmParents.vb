@@ -52,8 +52,8 @@ Public Class frmParents
         ' The trait scale, as TestPedigrees uses it for progenies.
         CorrectGen = -arithMean(NumParents, genValue_P)
         Dim sd As Double = StdDev(NumParents, genValue_P)
-        If sd > 0 Then ScaleFTrait = (Variance * Heritab / 100) / sd Else ScaleFTrait = 1
-        SDEnvir = Variance * ((100 - Heritab) / 100.0)
+        If sd > 0 Then ScaleFTrait = Math.Sqrt(Variance * Heritab / 100) / sd Else ScaleFTrait = 1
+        SDEnvir = Math.Sqrt(Variance * ((100 - Heritab) / 100.0))
         For n As Integer = 1 To NumParents
             Phenotype_P(n) = MeanFPop + (genValue_P(n) + CorrectGen) * ScaleFTrait + ValueNormDist(0, SDEnvir)
             genValue(n) = genValue_P(n)

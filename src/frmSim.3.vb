@@ -405,8 +405,8 @@ Partial Public Class frmSim
             Else
 
                 ' The same set is written twice, as training rows and prediction rows. The R split
-                ' below uses N_Pop1 as training size, so the rows only line up when N_Pop1 equals
-                ' N_Pop2.
+                ' below uses N_Pop1 as training size, so N_Pop1 takes the size of this set.
+                N_Pop1 = N_Pop2
                 For q = 1 To N_Pop2 'first population
                     PrintLine(1, Test_Genotypes(q))
                 Next
@@ -590,14 +590,22 @@ Partial Public Class frmSim
             Label20.Visible = True
             Application.DoEvents()
 
-            ' Blocks until R creates output.txt. countDel starts at 1, so the first time the file
-            ' is seen ends the loop; R is then waited for, since it may still be writing the file.
-            Do While countDel > 0
+            ' Waits until R creates output.txt or ends. countDel starts at 1, so the first time the
+            ' file is seen ends the loop; R is then waited for, since it may still be writing the
+            ' file. If R ends without writing it, the run stops with a message.
+            Do While countDel > 0 And Not R_p.HasExited
                 If IO.File.Exists(filename) = True Then
                     countDel = countDel - 1
                 End If
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
             Loop
             R_p.WaitForExit()
+            R_p.Close()
+            If IO.File.Exists(filename) = False Then
+                MsgBox("R ended without writing " & filename & " !")
+                Exit Sub
+            End If
 
             Label20.Text = "gBLUP - reading predicted breeding values!"
             Label20.Visible = True
@@ -676,6 +684,8 @@ Partial Public Class frmSim
 
             Else
 
+                N_Pop1 = N_Pop2
+                ReDim Genotypes_Pop1(N_Pop2), Phenotypes_Pop1(N_Pop2)
                 For q = 1 To N_Pop2
 
                     Genotypes_Pop1(q) = Genotypes_Pop2(q)

@@ -320,9 +320,9 @@ Partial Public Class frmSim
             Next j
             '============================================================
             Dim PhenSD(NPeeds) As Double
-            ' Heritab is a percentage. For example, Variance = 4 and Heritab = 30 give SDEnvir = 4
-            ' * 0.7 = 2.8.
-            SDEnvir = Variance * ((100 - Heritab) / 100.0)
+            ' Heritab is a percentage. For example, Variance = 4 and Heritab = 30 give an
+            ' environmental variance of 4 * 0.7 = 2.8 and SDEnvir = Sqrt(2.8), about 1.67.
+            SDEnvir = Math.Sqrt(Variance * ((100 - Heritab) / 100.0))
             For j = 1 To NPeeds
                 Dim Noise As Double = 0.0
                 Dim EffectE As Double = 0.0
@@ -407,6 +407,7 @@ Partial Public Class frmSim
             Dim VarMax As Double
             Dim NumMax As Integer
             VarMax = 0
+            NumMax = 0
             For c = 1 To NumCausalLoci
                 If Selected_Causal_SNP(c) = 0 Then
                     ' The comparison is strict, so on a tie the lower index wins, and a locus with
@@ -419,7 +420,7 @@ Partial Public Class frmSim
             Next
             Ac_Sum_Var = Ac_Sum_Var + Phen_w_var(NumMax)
             Dim Dum1 As Object = Ac_Sum_Var
-            If Ac_Sum_Var < PercNow Then
+            If NumMax > 0 And Ac_Sum_Var < PercNow Then
                 Selected_Causal_SNP(NumMax) = 1
                 CountLoci = CountLoci + 1
             Else
@@ -585,6 +586,7 @@ Partial Public Class frmSim
                     If opt_Select_Ind = 6 Then
                         N_Pop2 = N
                         gBLUP(Ac_Gen)
+                        If IO.File.Exists(Path_R_Dir & "output.txt") = False Then Exit Sub
                         crit = BlupValue
                     End If
                 End If

@@ -624,23 +624,23 @@ L0:
         If fileHapMap = "" Then Exit Sub
         ' Splitting into parts limits memory. Per individual only the current part's slice is
         ' kept, and stGenotype and lineSNP are erased once the part is written.
-        NumParts = InputBox("Number of steps for data reading and writing?")
+        NumParts = Val(InputBox("Number of steps for data reading and writing?"))
         NumParts = Val(NumParts)
         ' Zero or negative values become a single part.
         If NumParts < 1 Then NumParts = 1
         ReDim Loci_L1(NumParts), Loci_L2(NumParts)
 
-        ' Part bounds: NumLoci / NumParts is rounded on assignment to Integer. With NumLoci = 10
-        ' and NumParts = 3, NumLociPart is 3 and the parts are 1-3, 4-7 and 8-10. Each later part
+        ' Part bounds: NumLoci \ NumParts drops the remainder. With NumLoci = 10 and NumParts =
+        ' 3, NumLociPart is 3 and the parts are 1-3, 4-6 and 7-10. Each later part
         ' starts one past the previous end, and the last part always ends at NumLoci.
-        Dim NumLociPart As Integer = NumLoci / NumParts
+        Dim NumLociPart As Integer = NumLoci \ NumParts
         For Part = 1 To NumParts
             If Part = 1 Then
                 Loci_L1(Part) = 1
                 Loci_L2(Part) = NumLociPart
             Else
                 Loci_L1(Part) = Loci_L2(Part - 1) + 1
-                Loci_L2(Part) = Loci_L1(Part) + NumLociPart
+                Loci_L2(Part) = Loci_L1(Part) + NumLociPart - 1
             End If
             ' With a single part this branch reads Loci_L2(0), which is 0, so the one part still
             ' runs from 1 to NumLoci.
@@ -692,6 +692,7 @@ L0:
                 Next
                 Dim genotyp As String
                 genotyp = sr1.ReadToEnd()
+                sr1.Close()
                 Dim ini As Integer
                 Dim lon As Integer
                 Dim genot As String
@@ -702,7 +703,6 @@ L0:
                 lon = 5 + (Loci_L2(Part) - Loci_L1(Part)) * 5
                 genot = genotyp.Substring(ini, lon)
                 stGenotype(numpa) = genot
-                sr1.Close()
                 '    Display available RAM
                 If count > 10 Then
                     ProgressBar1.Value = numpa
@@ -1388,7 +1388,11 @@ L0:
             End If
         End If
         If FreAllel_T(Locus) > 0 Then
-            Allel = Allel & "/T"
+            If X = 1 Then
+                Allel = Allel & "/T"
+            Else
+                Allel = Allel & "T"
+            End If
         End If
         ' The row starts with the 11 fixed columns of the header: name, alleles, chromosome,
         ' position, strand "+" and six "NA" values for assembly, center, protLSID, assayLSID,
@@ -1487,19 +1491,19 @@ L0:
         FileOpen(1, fileHapMap, OpenMode.Output)
         PrintLine(1, line2)
         FileClose(1)
-        NumParts = InputBox("Number of steps for data reading and writing?")
+        NumParts = Val(InputBox("Number of steps for data reading and writing?"))
         NumParts = Val(NumParts)
         If NumParts < 1 Then NumParts = 1
         ReDim Loci_L1(NumParts), Loci_L2(NumParts)
 
-        Dim NumLociPart As Integer = NumLoci / NumParts
+        Dim NumLociPart As Integer = NumLoci \ NumParts
         For Part = 1 To NumParts
             If Part = 1 Then
                 Loci_L1(Part) = 1
                 Loci_L2(Part) = NumLociPart
             Else
                 Loci_L1(Part) = Loci_L2(Part - 1) + 1
-                Loci_L2(Part) = Loci_L1(Part) + NumLociPart
+                Loci_L2(Part) = Loci_L1(Part) + NumLociPart - 1
             End If
             If Part = NumParts Then
                 Loci_L1(Part) = Loci_L2(Part - 1) + 1
@@ -1507,7 +1511,7 @@ L0:
             End If
         Next
         For Part = 1 To NumParts
-            ProgressBar1.Maximum = NumParents
+            ProgressBar1.Maximum = NumF1
             ProgressBar1.Minimum = 1
 
             Label1.Text = Part & " of " & NumParts & ": Create Hapmap-file: reading genotypes parents"
@@ -1517,6 +1521,7 @@ L0:
             Dim m_total As Double
             Dim count As Integer = 0
             For numpa = 1 To NumF1
+                count = count + 1
                 Dim dir As String
                 ' Offspring files are read from ProjectDir\F<n>\F<n>_<i>.txt, where n is the
                 ' chosen generation and i the individual number from 1.
@@ -1528,6 +1533,7 @@ L0:
                 Next
                 Dim genotyp As String
                 genotyp = sr1.ReadToEnd()
+                sr1.Close()
                 Dim ini As Integer
                 Dim lon As Integer
                 Dim genot As String
@@ -1536,7 +1542,6 @@ L0:
 
                 genot = genotyp.Substring(ini, lon)
                 stGenotype(numpa) = genot
-                sr1.Close()
                 '    Display available RAM
                 If count > 10 Then
                     ProgressBar1.Value = numpa

@@ -22,4 +22,22 @@ Public Class GblupTests
         Assert.All(acc, Sub(a) Assert.InRange(a, -1.0, 1.0))
         Assert.True(acc.Distinct().Count() > 1)
     End Sub
+
+    <Fact>
+    Public Sub Genomic_BLUP_takes_more_individuals_than_parents_and_stops_when_R_fails()
+        ParentsTests.MakeProject(150, 30)
+        Using f = SimulationTests.OpenSim(2, 40, 30, 30)
+            f.TextBox21.Text = "100"
+            f.CheckBox10.Checked = True
+            f.Button1.PerformClick()
+            Assert.Equal("F2", f.TextBox11.Text)
+            Assert.Equal(3, File.ReadAllLines(ProjectDir & "/main/Selection_record.txt").Length)
+            ' An R program that ends without output.txt stops the run with a message.
+            f.TextBox22.Text = "false"
+            Dim t = Answer(Nothing)
+            f.Button1.PerformClick()
+            Assert.False(t.Enabled)
+        End Using
+        Assert.Single(File.ReadAllLines(ProjectDir & "/main/Selection_record.txt"))
+    End Sub
 End Class

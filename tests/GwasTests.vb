@@ -74,6 +74,8 @@ Public Class GwasTests
             Dim p = If(causal.Take(3).Contains(l), "1.0E-9", "0.2")
             rows.Add(String.Join(vbTab, {"Trait1", "SNP_" & l, ChromLocus(l), PosLocus(l), "2", "5.1", "1.0E-9", "0.4", "5.0", p, "0.1", "1.1", "0.3", "95", "0.05", "1.5", "2.5", "300.1"}))
         Next
+        ' A "None" row after a significant row counts for nothing.
+        rows.Insert(causal(0) + 2, "Trait1" & vbTab & "None")
         File.WriteAllLines(f, rows)
         Using g = OpenGwas()
             Answer(f)
@@ -135,6 +137,9 @@ Public Class GwasTests
             Answer(GlmEffects())
             g.ToolStripMenuItem2.PerformClick()
             g.Button1.PerformClick()
+            ' A cancelled generation prompt ends in the message; the next run still works.
+            Answer(Nothing, Nothing)
+            g.Button2.PerformClick()
             Answer("2")
             g.Button2.PerformClick()
             Assert.Equal("F 2", g.TextBox12.Text)

@@ -39,6 +39,9 @@ Public Class ParentsTests
             Assert.InRange(Phenotype_P(n) - MeanFPop - (genValue_P(n) + CorrectGen) * ScaleFTrait, -3 * SDEnvir, 3 * SDEnvir)
         Next
         Assert.Equal(-Enumerable.Range(1, 8).Average(Function(n) genValue_P(n)), CorrectGen, 9)
+        ' Phenotypic variance 10 with heritability 50 %: genetic and environmental SD are Sqrt(5).
+        Assert.Equal(Math.Sqrt(5), SDEnvir, 9)
+        Assert.Equal(Math.Sqrt(5), StdDev(8, genValue_P) * ScaleFTrait, 9)
         Assert.Equal(8, File.ReadAllLines(ProjectDir & "/main/P_Ancestor_File.txt").Length)
     End Sub
 
@@ -88,6 +91,15 @@ Public Class ParentsTests
                 Dim expected = String.Concat(g(l - 1).Split(CChar(vbTab)).Select(Function(c) "ACGT"(CInt(c) - 1)))
                 Assert.Equal(expected, rows(l)(10 + n))
             Next
+        Next
+        ' A cancelled steps prompt gives one part; 20 steps on 30 loci give parts of one locus.
+        For Each steps In {Nothing, "20"}
+            Using s As New frmStart
+                s.Show()
+                Answer(hap & "_" & steps, steps)
+                s.SaveParentsAsHapmapfileToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal(File.ReadAllLines(hap), File.ReadAllLines(hap & "_" & steps))
         Next
     End Sub
 End Class

@@ -55,6 +55,16 @@ Public Class SimulationTests
         Assert.Equal(12, Directory.GetFiles(ProjectDir & "/F2").Length)
         Assert.Equal(3, File.ReadAllLines(ProjectDir & "/main/Selection_record.txt").Length)
         If method = 2 Then Assert.Equal(10 + 12, File.ReadAllLines(ProjectDir & "/main/Pedigree_test.txt").Length)
+        ' Progenies differ by Mendelian sampling and the environment: variance 10, heritability 50 %.
+        If method = 2 Then Assert.InRange(File.ReadAllLines(ProjectDir & "/main/Pedigree_test.txt").Average(Function(r) CDbl(r.Split(CChar(vbTab))(8))), 1.0, 4.0)
+    End Sub
+
+    <Fact>
+    Public Sub Mean_SD_gives_back_the_mean_and_the_population_sd()
+        Dim m, sd As Double
+        Mean_SD(4, {0, 1, 2, 3, 6}, m, sd)
+        Assert.Equal(3.0, m)
+        Assert.Equal(Math.Sqrt(3.5), sd, 9)
     End Sub
 
     <Fact>
@@ -134,5 +144,11 @@ Public Class SimulationTests
             Assert.Equal(18, rows(l).Length)
             Assert.Equal(String.Concat(g(l + 1).Split(CChar(vbTab)).Select(Function(c) "ACGT"(CInt(c) - 1))), rows(l)(17))
         Next
+        Using s As New frmStart
+            s.Show()
+            Answer("2", hap & "20", "20")
+            s.SaveOffspringAsHapmapfileToolStripMenuItem.PerformClick()
+        End Using
+        Assert.Equal(File.ReadAllLines(hap), File.ReadAllLines(hap & "20"))
     End Sub
 End Class
