@@ -1464,7 +1464,8 @@ L0:
 
         Dim NumF As Integer
         If NumGen > 0 Then
-            NumF = InputBox("Which F-Generation: 1-" & NumGen & " ?")
+            NumF = Val(InputBox("Which F-Generation: 1-" & NumGen & " ?"))
+            If NumF < 1 Then Exit Sub
             ' When generations exist, NumF1 is replaced by NumInd. The header and the list of
             ' files then use the individual count per generation.
             NumF1 = NumInd

@@ -148,6 +148,11 @@ Public Class SimulationTests
             s.Show()
             Answer("2", hap & "20", "20")
             s.SaveOffspringAsHapmapfileToolStripMenuItem.PerformClick()
+            ' A cancelled generation prompt ends the export.
+            Dim t = Answer(Nothing, Nothing)
+            s.SaveOffspringAsHapmapfileToolStripMenuItem.PerformClick()
+            Assert.True(t.Enabled)
+            t.Stop()
         End Using
         Assert.Equal(File.ReadAllLines(hap), File.ReadAllLines(hap & "20"))
     End Sub
