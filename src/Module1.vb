@@ -440,29 +440,36 @@ Module Module1
         'Pass one: Read in the first parent
         FileOpen(1, fileparent1, OpenMode.Input)
         Dim txt As String
-        txt = LineInput(1)
-        txt = LineInput(1)
         Dim xx1 As Integer
         Dim i As Integer
-        For i = 1 To NumLoci
-            Input(1, xx1)
-            x1(i) = xx1
-            Input(1, xx1)
-            x2(i) = xx1
-        Next
-        FileClose(1)
+        ' Finally closes file number 1 also when a parent file is short or holds text.
+        Try
+            txt = LineInput(1)
+            txt = LineInput(1)
+            For i = 1 To NumLoci
+                Input(1, xx1)
+                x1(i) = xx1
+                Input(1, xx1)
+                x2(i) = xx1
+            Next
+        Finally
+            FileClose(1)
+        End Try
 
         FileOpen(1, fileparent2, OpenMode.Input)
-        txt = LineInput(1)
-        txt = LineInput(1)
         Dim yy1 As Integer
-        For i = 1 To NumLoci
-            Input(1, yy1)
-            y1(i) = yy1
-            Input(1, yy1)
-            y2(i) = yy1
-        Next
-        FileClose(1)
+        Try
+            txt = LineInput(1)
+            txt = LineInput(1)
+            For i = 1 To NumLoci
+                Input(1, yy1)
+                y1(i) = yy1
+                Input(1, yy1)
+                y2(i) = yy1
+            Next
+        Finally
+            FileClose(1)
+        End Try
 
         ' Each call replaces the previous offspring's alleles.
         ReDim wF(NumLoci)

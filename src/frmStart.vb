@@ -160,81 +160,84 @@ Public Class frmStart
         Dim NumPar As Integer
         Dim NumOff As Integer
         count = 0
-        Do While sr.Peek > -1
-            count = count + 1
-            str = sr.ReadLine
-            If count = 1 Then ProjectName = str
-            If count = 2 Then ProjectDir = str
-            If count = 3 Then logFile = str
-            If count = 4 Then NameGenomeFile = str
-            If count = 5 Then NumLoci = CInt(str)
-            If count = 6 Then NumChrom = CInt(str)
-            If count = 7 Then GenomeSize = CSng(str)
-            If count = 8 Then FreBiSNPs = CInt(str)
-            If count = 9 Then FreTriSNPs = CInt(str)
-            If count = 10 Then FreTetraSNPs = CInt(str)
-            If count = 11 Then FreCA95 = CInt(str)
-            If count = 12 Then FreCA90 = CInt(str)
-            If count = 13 Then FreCa50 = CInt(str)
-            If count = 14 Then CrossOver = CDbl(str)
-            If count = 15 Then NamTrait = str
-            If count = 16 Then MeanFPop = CSng(str)
-            If count = 17 Then Variance = CDbl(str)
-            If count = 18 Then ScaleFTrait = CDbl(str)
-            If count = 19 Then CorrectGen = CDbl(str)
-            If count = 20 Then SDEnvir = CDbl(str)
-            If count = 21 Then NullTrait = CDbl(str)
-            If count = 22 Then NumCausalLoci = CInt(str)
-            If count = 23 Then Heritab = CInt(str)
-            If count = 24 Then optDistEffects = CInt(str)
-            If count = 25 Then ExponentLoci = CDbl(str)
-            If count = 26 Then SDNormEffects = CDbl(str)
-            If count = 27 Then NumParents = CInt(str)
-            If count = 27 Then
-                ReDim genValue_P(NumParents)
-                ReDim genValue(NumParents)
-                ReDim Phenotype_P(NumParents)
-                ReDim Module1.Phenotype(NumParents)
-                ReDim w_cL_P(NumParents, NumCausalLoci)
-                ReDim m_cL_P(NumParents, NumCausalLoci)
-                ReDim Num_cL(NumCausalLoci)
-            End If
-            If count = 28 Then NumAncestors = CInt(str)
-            If count = 29 Then NumF1 = CInt(str)
-            If count = 30 Then FileArchitecture = str
-            If count = 31 Then FileQG = str
-            If count = 32 Then NumGen = CInt(str)
-            If count = 33 Then NumInd = CInt(str)
-            If count = 34 Then genotype = str
-            If count = 35 Then File_cl_Parents = str
-            If count = 36 Then phenotype = str
-            If count > 36 Then
-                If readDigital = 2 Then readDigital = 1
-                If readDigital = 0 Then
-                    NumOff = NumOff + 1
-                    genValue_P(NumOff) = CDbl(str)
-                    genValue(NumOff) = genValue_P(NumOff)
-                    readDigital = 2
-                    Dim xt As String
-                    ' The Double is turned into text with the current culture, so a comma or a
-                    ' point in it shows which decimal separator is in use. For whole numbers
-                    ' DigitalCode keeps its earlier value.
-                    xt = genValue(NumOff)
-                    If xt.Contains(",") Then DigitalCode = 1
-                    If xt.Contains(".") Then DigitalCode = 2
+        Try
+            Do While sr.Peek > -1
+                count = count + 1
+                str = sr.ReadLine
+                If count = 1 Then ProjectName = str
+                If count = 2 Then ProjectDir = str
+                If count = 3 Then logFile = str
+                If count = 4 Then NameGenomeFile = str
+                If count = 5 Then NumLoci = CInt(str)
+                If count = 6 Then NumChrom = CInt(str)
+                If count = 7 Then GenomeSize = CSng(str)
+                If count = 8 Then FreBiSNPs = CInt(str)
+                If count = 9 Then FreTriSNPs = CInt(str)
+                If count = 10 Then FreTetraSNPs = CInt(str)
+                If count = 11 Then FreCA95 = CInt(str)
+                If count = 12 Then FreCA90 = CInt(str)
+                If count = 13 Then FreCa50 = CInt(str)
+                If count = 14 Then CrossOver = CDbl(str)
+                If count = 15 Then NamTrait = str
+                If count = 16 Then MeanFPop = CSng(str)
+                If count = 17 Then Variance = CDbl(str)
+                If count = 18 Then ScaleFTrait = CDbl(str)
+                If count = 19 Then CorrectGen = CDbl(str)
+                If count = 20 Then SDEnvir = CDbl(str)
+                If count = 21 Then NullTrait = CDbl(str)
+                If count = 22 Then NumCausalLoci = CInt(str)
+                If count = 23 Then Heritab = CInt(str)
+                If count = 24 Then optDistEffects = CInt(str)
+                If count = 25 Then ExponentLoci = CDbl(str)
+                If count = 26 Then SDNormEffects = CDbl(str)
+                If count = 27 Then NumParents = CInt(str)
+                If count = 27 Then
+                    ReDim genValue_P(NumParents)
+                    ReDim genValue(NumParents)
+                    ReDim Phenotype_P(NumParents)
+                    ReDim Module1.Phenotype(NumParents)
+                    ReDim w_cL_P(NumParents, NumCausalLoci)
+                    ReDim m_cL_P(NumParents, NumCausalLoci)
+                    ReDim Num_cL(NumCausalLoci)
                 End If
-                If readDigital = 1 Then
-                    NumPar = NumPar + 1
-                    Phenotype_P(NumPar) = CDbl(str)
-                    Module1.Phenotype(NumPar) = Phenotype_P(NumPar)
-                    readDigital = 0
+                If count = 28 Then NumAncestors = CInt(str)
+                If count = 29 Then NumF1 = CInt(str)
+                If count = 30 Then FileArchitecture = str
+                If count = 31 Then FileQG = str
+                If count = 32 Then NumGen = CInt(str)
+                If count = 33 Then NumInd = CInt(str)
+                If count = 34 Then genotype = str
+                If count = 35 Then File_cl_Parents = str
+                If count = 36 Then phenotype = str
+                If count > 36 Then
+                    If readDigital = 2 Then readDigital = 1
+                    If readDigital = 0 Then
+                        NumOff = NumOff + 1
+                        genValue_P(NumOff) = CDbl(str)
+                        genValue(NumOff) = genValue_P(NumOff)
+                        readDigital = 2
+                        Dim xt As String
+                        ' The Double is turned into text with the current culture, so a comma or a
+                        ' point in it shows which decimal separator is in use. For whole numbers
+                        ' DigitalCode keeps its earlier value.
+                        xt = genValue(NumOff)
+                        If xt.Contains(",") Then DigitalCode = 1
+                        If xt.Contains(".") Then DigitalCode = 2
+                    End If
+                    If readDigital = 1 Then
+                        NumPar = NumPar + 1
+                        Phenotype_P(NumPar) = CDbl(str)
+                        Module1.Phenotype(NumPar) = Phenotype_P(NumPar)
+                        readDigital = 0
+                    End If
                 End If
-            End If
 
 
-        Loop
-        ' Closing the reader also closes the FileStream it wraps.
-        sr.Close()
+            Loop
+        Finally
+            ' Closing the reader also closes the FileStream it wraps, also when a line fails to convert.
+            sr.Close()
+        End Try
     End Sub
 
     Private Sub ChromosomesAllelesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ChromosomesAllelesToolStripMenuItem.Click
