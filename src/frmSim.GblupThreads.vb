@@ -28,7 +28,7 @@ Partial Public Class frmSim
 
 #End Region
 
-#Region "Code-Multi Threat"
+#Region "Code-Multi Thread"
 
     ''' <summary>
     ''' Splits items 1..N into one contiguous range per worker and starts the workers. It then
@@ -83,176 +83,176 @@ Partial Public Class frmSim
                 Lim_R1_2(i) = d1
             End If
         Next i
-        ' Worker k runs DoThreat_R1_k, which reads only slot k of the limit arrays. The thread
+        ' Worker k runs DoThread_R1_k, which reads only slot k of the limit arrays. The thread
         ' index and the method number must stay paired.
         If NumTR_R1 >= 1 Then
-            t(1) = New System.Threading.Thread(AddressOf DoThreat_R1_1)
+            t(1) = New System.Threading.Thread(AddressOf DoThread_R1_1)
             t(1).Start()
         End If
 
         If NumTR_R1 >= 2 Then
-            t(2) = New System.Threading.Thread(AddressOf DoThreat_R1_2)
+            t(2) = New System.Threading.Thread(AddressOf DoThread_R1_2)
             t(2).Start()
         End If
         If NumTR_R1 >= 3 Then
-            t(3) = New System.Threading.Thread(AddressOf DoThreat_R1_3)
+            t(3) = New System.Threading.Thread(AddressOf DoThread_R1_3)
             t(3).Start()
         End If
 
         If NumTR_R1 >= 4 Then
-            t(4) = New System.Threading.Thread(AddressOf DoThreat_R1_4)
+            t(4) = New System.Threading.Thread(AddressOf DoThread_R1_4)
             t(4).Start()
         End If
         If NumTR_R1 >= 5 Then
-            t(5) = New System.Threading.Thread(AddressOf DoThreat_R1_5)
+            t(5) = New System.Threading.Thread(AddressOf DoThread_R1_5)
             t(5).Start()
         End If
 
         If NumTR_R1 >= 6 Then
-            t(6) = New System.Threading.Thread(AddressOf DoThreat_R1_6)
+            t(6) = New System.Threading.Thread(AddressOf DoThread_R1_6)
             t(6).Start()
         End If
         If NumTR_R1 >= 7 Then
-            t(7) = New System.Threading.Thread(AddressOf DoThreat_R1_7)
+            t(7) = New System.Threading.Thread(AddressOf DoThread_R1_7)
             t(7).Start()
         End If
         If NumTR_R1 >= 8 Then
-            t(8) = New System.Threading.Thread(AddressOf DoThreat_R1_8)
+            t(8) = New System.Threading.Thread(AddressOf DoThread_R1_8)
             t(8).Start()
         End If
 
         If NumTR_R1 >= 9 Then
-            t(9) = New System.Threading.Thread(AddressOf DoThreat_R1_9)
+            t(9) = New System.Threading.Thread(AddressOf DoThread_R1_9)
             t(9).Start()
         End If
         If NumTR_R1 >= 10 Then
-            t(10) = New System.Threading.Thread(AddressOf DoThreat_R1_10)
+            t(10) = New System.Threading.Thread(AddressOf DoThread_R1_10)
             t(10).Start()
         End If
 
         If NumTR_R1 >= 11 Then
-            t(11) = New System.Threading.Thread(AddressOf DoThreat_R1_11)
+            t(11) = New System.Threading.Thread(AddressOf DoThread_R1_11)
             t(11).Start()
         End If
         If NumTR_R1 >= 12 Then
-            t(12) = New System.Threading.Thread(AddressOf DoThreat_R1_12)
+            t(12) = New System.Threading.Thread(AddressOf DoThread_R1_12)
             t(12).Start()
         End If
 
         If NumTR_R1 >= 13 Then
-            t(13) = New System.Threading.Thread(AddressOf DoThreat_R1_13)
+            t(13) = New System.Threading.Thread(AddressOf DoThread_R1_13)
             t(13).Start()
         End If
         If NumTR_R1 >= 14 Then
-            t(14) = New System.Threading.Thread(AddressOf DoThreat_R1_14)
+            t(14) = New System.Threading.Thread(AddressOf DoThread_R1_14)
             t(14).Start()
         End If
 
         If NumTR_R1 >= 15 Then
-            t(15) = New System.Threading.Thread(AddressOf DoThreat_R1_15)
+            t(15) = New System.Threading.Thread(AddressOf DoThread_R1_15)
             t(15).Start()
         End If
         If NumTR_R1 >= 16 Then
-            t(16) = New System.Threading.Thread(AddressOf DoThreat_R1_16)
+            t(16) = New System.Threading.Thread(AddressOf DoThread_R1_16)
             t(16).Start()
         End If
 
         If NumTR_R1 >= 17 Then
-            t(17) = New System.Threading.Thread(AddressOf DoThreat_R1_17)
+            t(17) = New System.Threading.Thread(AddressOf DoThread_R1_17)
             t(17).Start()
         End If
         If NumTR_R1 >= 18 Then
-            t(18) = New System.Threading.Thread(AddressOf DoThreat_R1_18)
+            t(18) = New System.Threading.Thread(AddressOf DoThread_R1_18)
             t(18).Start()
         End If
 
         If NumTR_R1 >= 19 Then
-            t(19) = New System.Threading.Thread(AddressOf DoThreat_R1_19)
+            t(19) = New System.Threading.Thread(AddressOf DoThread_R1_19)
             t(19).Start()
         End If
         If NumTR_R1 >= 20 Then
-            t(20) = New System.Threading.Thread(AddressOf DoThreat_R1_20)
+            t(20) = New System.Threading.Thread(AddressOf DoThread_R1_20)
             t(20).Start()
         End If
 
         If NumTR_R1 >= 21 Then
-            t(21) = New System.Threading.Thread(AddressOf DoThreat_R1_21)
+            t(21) = New System.Threading.Thread(AddressOf DoThread_R1_21)
             t(21).Start()
         End If
         If NumTR_R1 >= 22 Then
-            t(22) = New System.Threading.Thread(AddressOf DoThreat_R1_22)
+            t(22) = New System.Threading.Thread(AddressOf DoThread_R1_22)
             t(22).Start()
         End If
 
         If NumTR_R1 >= 23 Then
-            t(23) = New System.Threading.Thread(AddressOf DoThreat_R1_23)
+            t(23) = New System.Threading.Thread(AddressOf DoThread_R1_23)
             t(23).Start()
         End If
         If NumTR_R1 >= 24 Then
-            t(24) = New System.Threading.Thread(AddressOf DoThreat_R1_24)
+            t(24) = New System.Threading.Thread(AddressOf DoThread_R1_24)
             t(24).Start()
         End If
 
         If NumTR_R1 >= 25 Then
-            t(25) = New System.Threading.Thread(AddressOf DoThreat_R1_25)
+            t(25) = New System.Threading.Thread(AddressOf DoThread_R1_25)
             t(25).Start()
         End If
         If NumTR_R1 >= 26 Then
-            t(26) = New System.Threading.Thread(AddressOf DoThreat_R1_26)
+            t(26) = New System.Threading.Thread(AddressOf DoThread_R1_26)
             t(26).Start()
         End If
 
         If NumTR_R1 >= 27 Then
-            t(27) = New System.Threading.Thread(AddressOf DoThreat_R1_27)
+            t(27) = New System.Threading.Thread(AddressOf DoThread_R1_27)
             t(27).Start()
         End If
         If NumTR_R1 >= 28 Then
-            t(28) = New System.Threading.Thread(AddressOf DoThreat_R1_28)
+            t(28) = New System.Threading.Thread(AddressOf DoThread_R1_28)
             t(28).Start()
         End If
 
         If NumTR_R1 >= 29 Then
-            t(29) = New System.Threading.Thread(AddressOf DoThreat_R1_29)
+            t(29) = New System.Threading.Thread(AddressOf DoThread_R1_29)
             t(29).Start()
         End If
         If NumTR_R1 >= 30 Then
-            t(30) = New System.Threading.Thread(AddressOf DoThreat_R1_30)
+            t(30) = New System.Threading.Thread(AddressOf DoThread_R1_30)
             t(30).Start()
         End If
 
         If NumTR_R1 >= 31 Then
-            t(31) = New System.Threading.Thread(AddressOf DoThreat_R1_31)
+            t(31) = New System.Threading.Thread(AddressOf DoThread_R1_31)
             t(31).Start()
         End If
         If NumTR_R1 >= 32 Then
-            t(32) = New System.Threading.Thread(AddressOf DoThreat_R1_32)
+            t(32) = New System.Threading.Thread(AddressOf DoThread_R1_32)
             t(32).Start()
         End If
 
         If NumTR_R1 >= 33 Then
-            t(33) = New System.Threading.Thread(AddressOf DoThreat_R1_33)
+            t(33) = New System.Threading.Thread(AddressOf DoThread_R1_33)
             t(33).Start()
         End If
         If NumTR_R1 >= 34 Then
-            t(34) = New System.Threading.Thread(AddressOf DoThreat_R1_34)
+            t(34) = New System.Threading.Thread(AddressOf DoThread_R1_34)
             t(34).Start()
         End If
 
         If NumTR_R1 >= 35 Then
-            t(35) = New System.Threading.Thread(AddressOf DoThreat_R1_35)
+            t(35) = New System.Threading.Thread(AddressOf DoThread_R1_35)
             t(35).Start()
         End If
         If NumTR_R1 >= 36 Then
-            t(36) = New System.Threading.Thread(AddressOf DoThreat_R1_36)
+            t(36) = New System.Threading.Thread(AddressOf DoThread_R1_36)
             t(36).Start()
         End If
 
         If NumTR_R1 >= 37 Then
-            t(37) = New System.Threading.Thread(AddressOf DoThreat_R1_37)
+            t(37) = New System.Threading.Thread(AddressOf DoThread_R1_37)
             t(37).Start()
         End If
         If NumTR_R1 >= 38 Then
-            t(38) = New System.Threading.Thread(AddressOf DoThreat_R1_38)
+            t(38) = New System.Threading.Thread(AddressOf DoThread_R1_38)
             t(38).Start()
         End If
 
@@ -290,10 +290,10 @@ Partial Public Class frmSim
     End Sub
     ''' <summary>
     ''' Worker 1. It processes items Lim_R1_1(1)..Lim_R1_2(1) and counts each finished item in
-    ''' Deliverable_R1(1). Every DoThreat_R1_k is the same code using only slot k, so an edit here
+    ''' Deliverable_R1(1). Every DoThread_R1_k is the same code using only slot k, so an edit here
     ''' must be repeated in all of them with each one's own index.
     ''' </summary>
-    Private Sub DoThreat_R1_1()
+    Private Sub DoThread_R1_1()
         Dim i, Num_2 As Int32
         ' Num_2 starts one below the first item and is raised before use, so it always equals i.
         Num_2 = Lim_R1_1(1) - 1
@@ -317,9 +317,9 @@ Partial Public Class frmSim
         Next i
     End Sub
     ''' <summary>
-    ''' Worker 2; same steps as DoThreat_R1_1 using slot 2 only.
+    ''' Worker 2; same steps as DoThread_R1_1 using slot 2 only.
     ''' </summary>
-    Private Sub DoThreat_R1_2()
+    Private Sub DoThread_R1_2()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(2) - 1
         For i = Lim_R1_1(2) To Lim_R1_2(2)
@@ -338,9 +338,9 @@ Partial Public Class frmSim
         Next i
     End Sub
     ''' <summary>
-    ''' Worker 3; same steps as DoThreat_R1_1 using slot 3 only.
+    ''' Worker 3; same steps as DoThread_R1_1 using slot 3 only.
     ''' </summary>
-    Private Sub DoThreat_R1_3()
+    Private Sub DoThread_R1_3()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(3) - 1
         For i = Lim_R1_1(3) To Lim_R1_2(3)
@@ -358,7 +358,7 @@ Partial Public Class frmSim
             Deliverable_R1(3) = Deliverable_R1(3) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_4()
+    Private Sub DoThread_R1_4()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(4) - 1
         For i = Lim_R1_1(4) To Lim_R1_2(4)
@@ -376,7 +376,7 @@ Partial Public Class frmSim
             Deliverable_R1(4) = Deliverable_R1(4) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_5()
+    Private Sub DoThread_R1_5()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(5) - 1
         For i = Lim_R1_1(5) To Lim_R1_2(5)
@@ -394,7 +394,7 @@ Partial Public Class frmSim
             Deliverable_R1(5) = Deliverable_R1(5) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_6()
+    Private Sub DoThread_R1_6()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(6) - 1
         For i = Lim_R1_1(6) To Lim_R1_2(6)
@@ -412,7 +412,7 @@ Partial Public Class frmSim
             Deliverable_R1(6) = Deliverable_R1(6) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_7()
+    Private Sub DoThread_R1_7()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(7) - 1
         For i = Lim_R1_1(7) To Lim_R1_2(7)
@@ -430,7 +430,7 @@ Partial Public Class frmSim
             Deliverable_R1(7) = Deliverable_R1(7) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_8()
+    Private Sub DoThread_R1_8()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(8) - 1
         For i = Lim_R1_1(8) To Lim_R1_2(8)
@@ -448,7 +448,7 @@ Partial Public Class frmSim
             Deliverable_R1(8) = Deliverable_R1(8) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_9()
+    Private Sub DoThread_R1_9()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(9) - 1
         For i = Lim_R1_1(9) To Lim_R1_2(9)
@@ -466,7 +466,7 @@ Partial Public Class frmSim
             Deliverable_R1(9) = Deliverable_R1(9) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_10()
+    Private Sub DoThread_R1_10()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(10) - 1
         For i = Lim_R1_1(10) To Lim_R1_2(10)
@@ -484,7 +484,7 @@ Partial Public Class frmSim
             Deliverable_R1(10) = Deliverable_R1(10) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_11()
+    Private Sub DoThread_R1_11()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(11) - 1
         For i = Lim_R1_1(11) To Lim_R1_2(11)
@@ -502,7 +502,7 @@ Partial Public Class frmSim
             Deliverable_R1(11) = Deliverable_R1(11) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_12()
+    Private Sub DoThread_R1_12()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(12) - 1
         For i = Lim_R1_1(12) To Lim_R1_2(12)
@@ -520,7 +520,7 @@ Partial Public Class frmSim
             Deliverable_R1(12) = Deliverable_R1(12) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_13()
+    Private Sub DoThread_R1_13()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(13) - 1
         For i = Lim_R1_1(13) To Lim_R1_2(13)
@@ -538,7 +538,7 @@ Partial Public Class frmSim
             Deliverable_R1(13) = Deliverable_R1(13) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_14()
+    Private Sub DoThread_R1_14()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(14) - 1
         For i = Lim_R1_1(14) To Lim_R1_2(14)
@@ -556,7 +556,7 @@ Partial Public Class frmSim
             Deliverable_R1(14) = Deliverable_R1(14) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_15()
+    Private Sub DoThread_R1_15()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(15) - 1
         For i = Lim_R1_1(15) To Lim_R1_2(15)
@@ -574,7 +574,7 @@ Partial Public Class frmSim
             Deliverable_R1(15) = Deliverable_R1(15) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_16()
+    Private Sub DoThread_R1_16()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(16) - 1
         For i = Lim_R1_1(16) To Lim_R1_2(16)
@@ -592,7 +592,7 @@ Partial Public Class frmSim
             Deliverable_R1(16) = Deliverable_R1(16) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_17()
+    Private Sub DoThread_R1_17()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(17) - 1
         For i = Lim_R1_1(17) To Lim_R1_2(17)
@@ -610,7 +610,7 @@ Partial Public Class frmSim
             Deliverable_R1(17) = Deliverable_R1(17) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_18()
+    Private Sub DoThread_R1_18()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(18) - 1
         For i = Lim_R1_1(18) To Lim_R1_2(18)
@@ -628,7 +628,7 @@ Partial Public Class frmSim
             Deliverable_R1(18) = Deliverable_R1(18) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_19()
+    Private Sub DoThread_R1_19()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(19) - 1
         For i = Lim_R1_1(19) To Lim_R1_2(19)
@@ -646,7 +646,7 @@ Partial Public Class frmSim
             Deliverable_R1(19) = Deliverable_R1(19) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_20()
+    Private Sub DoThread_R1_20()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(20) - 1
         For i = Lim_R1_1(20) To Lim_R1_2(20)
@@ -664,7 +664,7 @@ Partial Public Class frmSim
             Deliverable_R1(20) = Deliverable_R1(20) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_21()
+    Private Sub DoThread_R1_21()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(21) - 1
         For i = Lim_R1_1(21) To Lim_R1_2(21)
@@ -682,7 +682,7 @@ Partial Public Class frmSim
             Deliverable_R1(21) = Deliverable_R1(21) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_22()
+    Private Sub DoThread_R1_22()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(22) - 1
         For i = Lim_R1_1(22) To Lim_R1_2(22)
@@ -700,7 +700,7 @@ Partial Public Class frmSim
             Deliverable_R1(22) = Deliverable_R1(22) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_23()
+    Private Sub DoThread_R1_23()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(23) - 1
         For i = Lim_R1_1(23) To Lim_R1_2(23)
@@ -718,7 +718,7 @@ Partial Public Class frmSim
             Deliverable_R1(23) = Deliverable_R1(23) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_24()
+    Private Sub DoThread_R1_24()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(24) - 1
         For i = Lim_R1_1(24) To Lim_R1_2(24)
@@ -736,7 +736,7 @@ Partial Public Class frmSim
             Deliverable_R1(24) = Deliverable_R1(24) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_25()
+    Private Sub DoThread_R1_25()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(25) - 1
         For i = Lim_R1_1(25) To Lim_R1_2(25)
@@ -754,7 +754,7 @@ Partial Public Class frmSim
             Deliverable_R1(25) = Deliverable_R1(25) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_26()
+    Private Sub DoThread_R1_26()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(26) - 1
         For i = Lim_R1_1(26) To Lim_R1_2(26)
@@ -772,7 +772,7 @@ Partial Public Class frmSim
             Deliverable_R1(26) = Deliverable_R1(26) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_27()
+    Private Sub DoThread_R1_27()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(27) - 1
         For i = Lim_R1_1(27) To Lim_R1_2(27)
@@ -790,7 +790,7 @@ Partial Public Class frmSim
             Deliverable_R1(27) = Deliverable_R1(27) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_28()
+    Private Sub DoThread_R1_28()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(28) - 1
         For i = Lim_R1_1(28) To Lim_R1_2(28)
@@ -808,7 +808,7 @@ Partial Public Class frmSim
             Deliverable_R1(28) = Deliverable_R1(28) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_29()
+    Private Sub DoThread_R1_29()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(29) - 1
         For i = Lim_R1_1(29) To Lim_R1_2(29)
@@ -826,7 +826,7 @@ Partial Public Class frmSim
             Deliverable_R1(29) = Deliverable_R1(29) + 1
         Next i
     End Sub
-    Private Sub DoThreat_R1_30()
+    Private Sub DoThread_R1_30()
         Dim i, Num_2 As Int32
         Num_2 = Lim_R1_1(30) - 1
         For i = Lim_R1_1(30) To Lim_R1_2(30)

@@ -17,7 +17,7 @@ Partial Public Class frmSim
     ''' the limit and counter arrays. If the upper limit is below the lower one, the loop body never
     ''' runs and the counter is left unchanged.
     ''' </summary>
-    Private Sub DoThreat_R1_31()
+    Private Sub DoThread_R1_31()
 
         Dim Iter_Lim1 As Integer
         Dim First_Value, Last_Value As Integer
@@ -50,9 +50,9 @@ Partial Public Class frmSim
         Next kk
     End Sub
     ''' <summary>
-    ''' Same as DoThreat_R1_31, for slot 32.
+    ''' Same as DoThread_R1_31, for slot 32.
     ''' </summary>
-    Private Sub DoThreat_R1_32()
+    Private Sub DoThread_R1_32()
 
         Dim Iter_Lim1 As Integer
         Dim First_Value, Last_Value As Integer
@@ -81,9 +81,9 @@ Partial Public Class frmSim
         Next kk
     End Sub
     ''' <summary>
-    ''' Same as DoThreat_R1_31, for slot 33.
+    ''' Same as DoThread_R1_31, for slot 33.
     ''' </summary>
-    Private Sub DoThreat_R1_33()
+    Private Sub DoThread_R1_33()
 
         Dim Iter_Lim1 As Integer
         Dim First_Value, Last_Value As Integer
@@ -112,9 +112,9 @@ Partial Public Class frmSim
         Next kk
     End Sub
     ''' <summary>
-    ''' Same as DoThreat_R1_31, for slot 34.
+    ''' Same as DoThread_R1_31, for slot 34.
     ''' </summary>
-    Private Sub DoThreat_R1_34()
+    Private Sub DoThread_R1_34()
 
         Dim Iter_Lim1 As Integer
         Dim First_Value, Last_Value As Integer
@@ -143,9 +143,9 @@ Partial Public Class frmSim
         Next kk
     End Sub
     ''' <summary>
-    ''' Same as DoThreat_R1_31, for slot 35.
+    ''' Same as DoThread_R1_31, for slot 35.
     ''' </summary>
-    Private Sub DoThreat_R1_35()
+    Private Sub DoThread_R1_35()
 
         Dim Iter_Lim1 As Integer
         Dim First_Value, Last_Value As Integer
@@ -174,9 +174,9 @@ Partial Public Class frmSim
         Next kk
     End Sub
     ''' <summary>
-    ''' Same as DoThreat_R1_31, for slot 36.
+    ''' Same as DoThread_R1_31, for slot 36.
     ''' </summary>
-    Private Sub DoThreat_R1_36()
+    Private Sub DoThread_R1_36()
 
         Dim Iter_Lim1 As Integer
         Dim First_Value, Last_Value As Integer
@@ -205,9 +205,9 @@ Partial Public Class frmSim
         Next kk
     End Sub
     ''' <summary>
-    ''' Same as DoThreat_R1_31, for slot 37.
+    ''' Same as DoThread_R1_31, for slot 37.
     ''' </summary>
-    Private Sub DoThreat_R1_37()
+    Private Sub DoThread_R1_37()
 
         Dim Iter_Lim1 As Integer
         Dim First_Value, Last_Value As Integer
@@ -236,9 +236,9 @@ Partial Public Class frmSim
         Next kk
     End Sub
     ''' <summary>
-    ''' Same as DoThreat_R1_31, for slot 38.
+    ''' Same as DoThread_R1_31, for slot 38.
     ''' </summary>
-    Private Sub DoThreat_R1_38()
+    Private Sub DoThread_R1_38()
 
         Dim Iter_Lim1 As Integer
         Dim First_Value, Last_Value As Integer

@@ -731,7 +731,7 @@ L0:
 
 
             ' The thread count is ProcessorCount minus 2, kept between 1 and 38 because only
-            ' DoThreat_1 to DoThreat_38 exist and are started below. Raising the cap needs more of
+            ' DoThread_1 to DoThread_38 exist and are started below. Raising the cap needs more of
             ' those methods and matching start blocks. With 8 processors this gives 6 threads;
             ' with 2 it gives 1.
             Dim nc As Integer = Environment.ProcessorCount
@@ -764,155 +764,155 @@ L0:
                 End If
             Next
             If NumTh >= 1 Then
-                Th_P(1) = New System.Threading.Thread(AddressOf DoThreat_1)
+                Th_P(1) = New System.Threading.Thread(AddressOf DoThread_1)
                 Th_P(1).Start()
             End If
             If NumTh >= 2 Then
-                Th_P(2) = New System.Threading.Thread(AddressOf DoThreat_2)
+                Th_P(2) = New System.Threading.Thread(AddressOf DoThread_2)
                 Th_P(2).Start()
             End If
             If NumTh >= 3 Then
-                Th_P(3) = New System.Threading.Thread(AddressOf DoThreat_3)
+                Th_P(3) = New System.Threading.Thread(AddressOf DoThread_3)
                 Th_P(3).Start()
             End If
             If NumTh >= 4 Then
-                Th_P(4) = New System.Threading.Thread(AddressOf DoThreat_4)
+                Th_P(4) = New System.Threading.Thread(AddressOf DoThread_4)
                 Th_P(4).Start()
             End If
             If NumTh >= 5 Then
-                Th_P(5) = New System.Threading.Thread(AddressOf DoThreat_5)
+                Th_P(5) = New System.Threading.Thread(AddressOf DoThread_5)
                 Th_P(5).Start()
             End If
             If NumTh >= 6 Then
-                Th_P(6) = New System.Threading.Thread(AddressOf DoThreat_6)
+                Th_P(6) = New System.Threading.Thread(AddressOf DoThread_6)
                 Th_P(6).Start()
             End If
             If NumTh >= 7 Then
-                Th_P(7) = New System.Threading.Thread(AddressOf DoThreat_7)
+                Th_P(7) = New System.Threading.Thread(AddressOf DoThread_7)
                 Th_P(7).Start()
             End If
             If NumTh >= 8 Then
-                Th_P(8) = New System.Threading.Thread(AddressOf DoThreat_8)
+                Th_P(8) = New System.Threading.Thread(AddressOf DoThread_8)
                 Th_P(8).Start()
             End If
             If NumTh >= 9 Then
-                Th_P(9) = New System.Threading.Thread(AddressOf DoThreat_9)
+                Th_P(9) = New System.Threading.Thread(AddressOf DoThread_9)
                 Th_P(9).Start()
             End If
             If NumTh >= 10 Then
-                Th_P(10) = New System.Threading.Thread(AddressOf DoThreat_10)
+                Th_P(10) = New System.Threading.Thread(AddressOf DoThread_10)
                 Th_P(10).Start()
             End If
             If NumTh >= 11 Then
-                Th_P(11) = New System.Threading.Thread(AddressOf DoThreat_11)
+                Th_P(11) = New System.Threading.Thread(AddressOf DoThread_11)
                 Th_P(11).Start()
             End If
             If NumTh >= 12 Then
-                Th_P(12) = New System.Threading.Thread(AddressOf DoThreat_12)
+                Th_P(12) = New System.Threading.Thread(AddressOf DoThread_12)
                 Th_P(12).Start()
             End If
             If NumTh >= 13 Then
-                Th_P(13) = New System.Threading.Thread(AddressOf DoThreat_13)
+                Th_P(13) = New System.Threading.Thread(AddressOf DoThread_13)
                 Th_P(13).Start()
             End If
             If NumTh >= 14 Then
-                Th_P(14) = New System.Threading.Thread(AddressOf DoThreat_14)
+                Th_P(14) = New System.Threading.Thread(AddressOf DoThread_14)
                 Th_P(14).Start()
             End If
             If NumTh >= 15 Then
-                Th_P(15) = New System.Threading.Thread(AddressOf DoThreat_15)
+                Th_P(15) = New System.Threading.Thread(AddressOf DoThread_15)
                 Th_P(15).Start()
             End If
             If NumTh >= 16 Then
-                Th_P(16) = New System.Threading.Thread(AddressOf DoThreat_16)
+                Th_P(16) = New System.Threading.Thread(AddressOf DoThread_16)
                 Th_P(16).Start()
             End If
             If NumTh >= 17 Then
-                Th_P(17) = New System.Threading.Thread(AddressOf DoThreat_17)
+                Th_P(17) = New System.Threading.Thread(AddressOf DoThread_17)
                 Th_P(17).Start()
             End If
             If NumTh >= 18 Then
-                Th_P(18) = New System.Threading.Thread(AddressOf DoThreat_18)
+                Th_P(18) = New System.Threading.Thread(AddressOf DoThread_18)
                 Th_P(18).Start()
             End If
             If NumTh >= 19 Then
-                Th_P(19) = New System.Threading.Thread(AddressOf DoThreat_19)
+                Th_P(19) = New System.Threading.Thread(AddressOf DoThread_19)
                 Th_P(19).Start()
             End If
             If NumTh >= 20 Then
-                Th_P(20) = New System.Threading.Thread(AddressOf DoThreat_20)
+                Th_P(20) = New System.Threading.Thread(AddressOf DoThread_20)
                 Th_P(20).Start()
             End If
             If NumTh >= 21 Then
-                Th_P(21) = New System.Threading.Thread(AddressOf DoThreat_21)
+                Th_P(21) = New System.Threading.Thread(AddressOf DoThread_21)
                 Th_P(21).Start()
             End If
             If NumTh >= 22 Then
-                Th_P(22) = New System.Threading.Thread(AddressOf DoThreat_22)
+                Th_P(22) = New System.Threading.Thread(AddressOf DoThread_22)
                 Th_P(22).Start()
             End If
             If NumTh >= 23 Then
-                Th_P(23) = New System.Threading.Thread(AddressOf DoThreat_23)
+                Th_P(23) = New System.Threading.Thread(AddressOf DoThread_23)
                 Th_P(23).Start()
             End If
             If NumTh >= 24 Then
-                Th_P(24) = New System.Threading.Thread(AddressOf DoThreat_24)
+                Th_P(24) = New System.Threading.Thread(AddressOf DoThread_24)
                 Th_P(24).Start()
             End If
             If NumTh >= 25 Then
-                Th_P(25) = New System.Threading.Thread(AddressOf DoThreat_25)
+                Th_P(25) = New System.Threading.Thread(AddressOf DoThread_25)
                 Th_P(25).Start()
             End If
             If NumTh >= 26 Then
-                Th_P(26) = New System.Threading.Thread(AddressOf DoThreat_26)
+                Th_P(26) = New System.Threading.Thread(AddressOf DoThread_26)
                 Th_P(26).Start()
             End If
             If NumTh >= 27 Then
-                Th_P(27) = New System.Threading.Thread(AddressOf DoThreat_27)
+                Th_P(27) = New System.Threading.Thread(AddressOf DoThread_27)
                 Th_P(27).Start()
             End If
             If NumTh >= 28 Then
-                Th_P(28) = New System.Threading.Thread(AddressOf DoThreat_28)
+                Th_P(28) = New System.Threading.Thread(AddressOf DoThread_28)
                 Th_P(28).Start()
             End If
             If NumTh >= 29 Then
-                Th_P(29) = New System.Threading.Thread(AddressOf DoThreat_29)
+                Th_P(29) = New System.Threading.Thread(AddressOf DoThread_29)
                 Th_P(29).Start()
             End If
             If NumTh >= 30 Then
-                Th_P(30) = New System.Threading.Thread(AddressOf DoThreat_30)
+                Th_P(30) = New System.Threading.Thread(AddressOf DoThread_30)
                 Th_P(30).Start()
             End If
             If NumTh >= 31 Then
-                Th_P(31) = New System.Threading.Thread(AddressOf DoThreat_31)
+                Th_P(31) = New System.Threading.Thread(AddressOf DoThread_31)
                 Th_P(31).Start()
             End If
             If NumTh >= 32 Then
-                Th_P(32) = New System.Threading.Thread(AddressOf DoThreat_32)
+                Th_P(32) = New System.Threading.Thread(AddressOf DoThread_32)
                 Th_P(32).Start()
             End If
             If NumTh >= 33 Then
-                Th_P(33) = New System.Threading.Thread(AddressOf DoThreat_33)
+                Th_P(33) = New System.Threading.Thread(AddressOf DoThread_33)
                 Th_P(33).Start()
             End If
             If NumTh >= 34 Then
-                Th_P(34) = New System.Threading.Thread(AddressOf DoThreat_34)
+                Th_P(34) = New System.Threading.Thread(AddressOf DoThread_34)
                 Th_P(34).Start()
             End If
             If NumTh >= 35 Then
-                Th_P(35) = New System.Threading.Thread(AddressOf DoThreat_35)
+                Th_P(35) = New System.Threading.Thread(AddressOf DoThread_35)
                 Th_P(35).Start()
             End If
             If NumTh >= 36 Then
-                Th_P(36) = New System.Threading.Thread(AddressOf DoThreat_36)
+                Th_P(36) = New System.Threading.Thread(AddressOf DoThread_36)
                 Th_P(36).Start()
             End If
             If NumTh >= 37 Then
-                Th_P(37) = New System.Threading.Thread(AddressOf DoThreat_37)
+                Th_P(37) = New System.Threading.Thread(AddressOf DoThread_37)
                 Th_P(37).Start()
             End If
             If NumTh >= 38 Then
-                Th_P(38) = New System.Threading.Thread(AddressOf DoThreat_38)
+                Th_P(38) = New System.Threading.Thread(AddressOf DoThread_38)
                 Th_P(38).Start()
             End If
             ' The UI thread sums the per-thread counters and refreshes the progress bar once every
@@ -971,10 +971,10 @@ L0:
         Next
     End Sub
     ''' <summary>
-    ''' Each DoThreat_n handles only Lim_1(n) to Lim_2(n) and is the only writer of
+    ''' Each DoThread_n handles only Lim_1(n) to Lim_2(n) and is the only writer of
     ''' Deliverable_Th(n), which the UI thread reads for progress. L always equals i.
     ''' </summary>
-    Private Sub DoThreat_1()
+    Private Sub DoThread_1()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(1) - 1
@@ -985,7 +985,7 @@ L0:
             Deliverable_Th(1) = Deliverable_Th(1) + 1
         Next
     End Sub
-    Private Sub DoThreat_2()
+    Private Sub DoThread_2()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(2) - 1
@@ -995,7 +995,7 @@ L0:
             Deliverable_Th(2) = Deliverable_Th(2) + 1
         Next
     End Sub
-    Private Sub DoThreat_3()
+    Private Sub DoThread_3()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(3) - 1
@@ -1005,7 +1005,7 @@ L0:
             Deliverable_Th(3) = Deliverable_Th(3) + 1
         Next
     End Sub
-    Private Sub DoThreat_4()
+    Private Sub DoThread_4()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(4) - 1
@@ -1015,7 +1015,7 @@ L0:
             Deliverable_Th(4) = Deliverable_Th(4) + 1
         Next
     End Sub
-    Private Sub DoThreat_5()
+    Private Sub DoThread_5()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(5) - 1
@@ -1025,7 +1025,7 @@ L0:
             Deliverable_Th(5) = Deliverable_Th(5) + 1
         Next
     End Sub
-    Private Sub DoThreat_6()
+    Private Sub DoThread_6()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(6) - 1
@@ -1035,7 +1035,7 @@ L0:
             Deliverable_Th(6) = Deliverable_Th(6) + 1
         Next
     End Sub
-    Private Sub DoThreat_7()
+    Private Sub DoThread_7()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(7) - 1
@@ -1045,7 +1045,7 @@ L0:
             Deliverable_Th(7) = Deliverable_Th(7) + 1
         Next
     End Sub
-    Private Sub DoThreat_8()
+    Private Sub DoThread_8()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(8) - 1
@@ -1055,7 +1055,7 @@ L0:
             Deliverable_Th(8) = Deliverable_Th(8) + 1
         Next
     End Sub
-    Private Sub DoThreat_9()
+    Private Sub DoThread_9()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(9) - 1
@@ -1065,7 +1065,7 @@ L0:
             Deliverable_Th(9) = Deliverable_Th(9) + 1
         Next
     End Sub
-    Private Sub DoThreat_10()
+    Private Sub DoThread_10()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(10) - 1
@@ -1075,7 +1075,7 @@ L0:
             Deliverable_Th(10) = Deliverable_Th(10) + 1
         Next
     End Sub
-    Private Sub DoThreat_11()
+    Private Sub DoThread_11()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(11) - 1
@@ -1085,7 +1085,7 @@ L0:
             Deliverable_Th(11) = Deliverable_Th(11) + 1
         Next
     End Sub
-    Private Sub DoThreat_12()
+    Private Sub DoThread_12()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(12) - 1
@@ -1095,7 +1095,7 @@ L0:
             Deliverable_Th(12) = Deliverable_Th(12) + 1
         Next
     End Sub
-    Private Sub DoThreat_13()
+    Private Sub DoThread_13()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(13) - 1
@@ -1105,7 +1105,7 @@ L0:
             Deliverable_Th(13) = Deliverable_Th(13) + 1
         Next
     End Sub
-    Private Sub DoThreat_14()
+    Private Sub DoThread_14()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(14) - 1
@@ -1115,7 +1115,7 @@ L0:
             Deliverable_Th(14) = Deliverable_Th(14) + 1
         Next
     End Sub
-    Private Sub DoThreat_15()
+    Private Sub DoThread_15()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(15) - 1
@@ -1125,7 +1125,7 @@ L0:
             Deliverable_Th(15) = Deliverable_Th(15) + 1
         Next
     End Sub
-    Private Sub DoThreat_16()
+    Private Sub DoThread_16()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(16) - 1
@@ -1135,7 +1135,7 @@ L0:
             Deliverable_Th(16) = Deliverable_Th(16) + 1
         Next
     End Sub
-    Private Sub DoThreat_17()
+    Private Sub DoThread_17()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(17) - 1
@@ -1145,7 +1145,7 @@ L0:
             Deliverable_Th(17) = Deliverable_Th(17) + 1
         Next
     End Sub
-    Private Sub DoThreat_18()
+    Private Sub DoThread_18()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(18) - 1
@@ -1155,7 +1155,7 @@ L0:
             Deliverable_Th(18) = Deliverable_Th(18) + 1
         Next
     End Sub
-    Private Sub DoThreat_19()
+    Private Sub DoThread_19()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(19) - 1
@@ -1165,7 +1165,7 @@ L0:
             Deliverable_Th(19) = Deliverable_Th(19) + 1
         Next
     End Sub
-    Private Sub DoThreat_20()
+    Private Sub DoThread_20()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(20) - 1
@@ -1175,7 +1175,7 @@ L0:
             Deliverable_Th(20) = Deliverable_Th(20) + 1
         Next
     End Sub
-    Private Sub DoThreat_21()
+    Private Sub DoThread_21()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(21) - 1
@@ -1185,7 +1185,7 @@ L0:
             Deliverable_Th(21) = Deliverable_Th(21) + 1
         Next
     End Sub
-    Private Sub DoThreat_22()
+    Private Sub DoThread_22()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(22) - 1
@@ -1195,7 +1195,7 @@ L0:
             Deliverable_Th(22) = Deliverable_Th(22) + 1
         Next
     End Sub
-    Private Sub DoThreat_23()
+    Private Sub DoThread_23()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(23) - 1
@@ -1205,7 +1205,7 @@ L0:
             Deliverable_Th(23) = Deliverable_Th(23) + 1
         Next
     End Sub
-    Private Sub DoThreat_24()
+    Private Sub DoThread_24()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(24) - 1
@@ -1215,7 +1215,7 @@ L0:
             Deliverable_Th(24) = Deliverable_Th(24) + 1
         Next
     End Sub
-    Private Sub DoThreat_25()
+    Private Sub DoThread_25()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(25) - 1
@@ -1225,7 +1225,7 @@ L0:
             Deliverable_Th(25) = Deliverable_Th(25) + 1
         Next
     End Sub
-    Private Sub DoThreat_26()
+    Private Sub DoThread_26()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(26) - 1
@@ -1235,7 +1235,7 @@ L0:
             Deliverable_Th(26) = Deliverable_Th(26) + 1
         Next
     End Sub
-    Private Sub DoThreat_27()
+    Private Sub DoThread_27()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(27) - 1
@@ -1245,7 +1245,7 @@ L0:
             Deliverable_Th(27) = Deliverable_Th(27) + 1
         Next
     End Sub
-    Private Sub DoThreat_28()
+    Private Sub DoThread_28()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(28) - 1
@@ -1255,7 +1255,7 @@ L0:
             Deliverable_Th(28) = Deliverable_Th(28) + 1
         Next
     End Sub
-    Private Sub DoThreat_29()
+    Private Sub DoThread_29()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(29) - 1
@@ -1265,7 +1265,7 @@ L0:
             Deliverable_Th(29) = Deliverable_Th(29) + 1
         Next
     End Sub
-    Private Sub DoThreat_30()
+    Private Sub DoThread_30()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(30) - 1
@@ -1275,7 +1275,7 @@ L0:
             Deliverable_Th(30) = Deliverable_Th(30) + 1
         Next
     End Sub
-    Private Sub DoThreat_31()
+    Private Sub DoThread_31()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(31) - 1
@@ -1285,7 +1285,7 @@ L0:
             Deliverable_Th(31) = Deliverable_Th(31) + 1
         Next
     End Sub
-    Private Sub DoThreat_32()
+    Private Sub DoThread_32()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(32) - 1
@@ -1295,7 +1295,7 @@ L0:
             Deliverable_Th(32) = Deliverable_Th(32) + 1
         Next
     End Sub
-    Private Sub DoThreat_33()
+    Private Sub DoThread_33()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(33) - 1
@@ -1305,7 +1305,7 @@ L0:
             Deliverable_Th(33) = Deliverable_Th(33) + 1
         Next
     End Sub
-    Private Sub DoThreat_34()
+    Private Sub DoThread_34()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(34) - 1
@@ -1315,7 +1315,7 @@ L0:
             Deliverable_Th(34) = Deliverable_Th(34) + 1
         Next
     End Sub
-    Private Sub DoThreat_35()
+    Private Sub DoThread_35()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(35) - 1
@@ -1325,7 +1325,7 @@ L0:
             Deliverable_Th(35) = Deliverable_Th(35) + 1
         Next
     End Sub
-    Private Sub DoThreat_36()
+    Private Sub DoThread_36()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(36) - 1
@@ -1335,7 +1335,7 @@ L0:
             Deliverable_Th(36) = Deliverable_Th(36) + 1
         Next
     End Sub
-    Private Sub DoThreat_37()
+    Private Sub DoThread_37()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(37) - 1
@@ -1345,7 +1345,7 @@ L0:
             Deliverable_Th(37) = Deliverable_Th(37) + 1
         Next
     End Sub
-    Private Sub DoThreat_38()
+    Private Sub DoThread_38()
         Dim i As Integer
         Dim L As Integer
         L = Lim_1(38) - 1
@@ -1595,155 +1595,155 @@ L0:
                 End If
             Next
             If NumTh >= 1 Then
-                Th_P(1) = New System.Threading.Thread(AddressOf DoThreat_1)
+                Th_P(1) = New System.Threading.Thread(AddressOf DoThread_1)
                 Th_P(1).Start()
             End If
             If NumTh >= 2 Then
-                Th_P(2) = New System.Threading.Thread(AddressOf DoThreat_2)
+                Th_P(2) = New System.Threading.Thread(AddressOf DoThread_2)
                 Th_P(2).Start()
             End If
             If NumTh >= 3 Then
-                Th_P(3) = New System.Threading.Thread(AddressOf DoThreat_3)
+                Th_P(3) = New System.Threading.Thread(AddressOf DoThread_3)
                 Th_P(3).Start()
             End If
             If NumTh >= 4 Then
-                Th_P(4) = New System.Threading.Thread(AddressOf DoThreat_4)
+                Th_P(4) = New System.Threading.Thread(AddressOf DoThread_4)
                 Th_P(4).Start()
             End If
             If NumTh >= 5 Then
-                Th_P(5) = New System.Threading.Thread(AddressOf DoThreat_5)
+                Th_P(5) = New System.Threading.Thread(AddressOf DoThread_5)
                 Th_P(5).Start()
             End If
             If NumTh >= 6 Then
-                Th_P(6) = New System.Threading.Thread(AddressOf DoThreat_6)
+                Th_P(6) = New System.Threading.Thread(AddressOf DoThread_6)
                 Th_P(6).Start()
             End If
             If NumTh >= 7 Then
-                Th_P(7) = New System.Threading.Thread(AddressOf DoThreat_7)
+                Th_P(7) = New System.Threading.Thread(AddressOf DoThread_7)
                 Th_P(7).Start()
             End If
             If NumTh >= 8 Then
-                Th_P(8) = New System.Threading.Thread(AddressOf DoThreat_8)
+                Th_P(8) = New System.Threading.Thread(AddressOf DoThread_8)
                 Th_P(8).Start()
             End If
             If NumTh >= 9 Then
-                Th_P(9) = New System.Threading.Thread(AddressOf DoThreat_9)
+                Th_P(9) = New System.Threading.Thread(AddressOf DoThread_9)
                 Th_P(9).Start()
             End If
             If NumTh >= 10 Then
-                Th_P(10) = New System.Threading.Thread(AddressOf DoThreat_10)
+                Th_P(10) = New System.Threading.Thread(AddressOf DoThread_10)
                 Th_P(10).Start()
             End If
             If NumTh >= 11 Then
-                Th_P(11) = New System.Threading.Thread(AddressOf DoThreat_11)
+                Th_P(11) = New System.Threading.Thread(AddressOf DoThread_11)
                 Th_P(11).Start()
             End If
             If NumTh >= 12 Then
-                Th_P(12) = New System.Threading.Thread(AddressOf DoThreat_12)
+                Th_P(12) = New System.Threading.Thread(AddressOf DoThread_12)
                 Th_P(12).Start()
             End If
             If NumTh >= 13 Then
-                Th_P(13) = New System.Threading.Thread(AddressOf DoThreat_13)
+                Th_P(13) = New System.Threading.Thread(AddressOf DoThread_13)
                 Th_P(13).Start()
             End If
             If NumTh >= 14 Then
-                Th_P(14) = New System.Threading.Thread(AddressOf DoThreat_14)
+                Th_P(14) = New System.Threading.Thread(AddressOf DoThread_14)
                 Th_P(14).Start()
             End If
             If NumTh >= 15 Then
-                Th_P(15) = New System.Threading.Thread(AddressOf DoThreat_15)
+                Th_P(15) = New System.Threading.Thread(AddressOf DoThread_15)
                 Th_P(15).Start()
             End If
             If NumTh >= 16 Then
-                Th_P(16) = New System.Threading.Thread(AddressOf DoThreat_16)
+                Th_P(16) = New System.Threading.Thread(AddressOf DoThread_16)
                 Th_P(16).Start()
             End If
             If NumTh >= 17 Then
-                Th_P(17) = New System.Threading.Thread(AddressOf DoThreat_17)
+                Th_P(17) = New System.Threading.Thread(AddressOf DoThread_17)
                 Th_P(17).Start()
             End If
             If NumTh >= 18 Then
-                Th_P(18) = New System.Threading.Thread(AddressOf DoThreat_18)
+                Th_P(18) = New System.Threading.Thread(AddressOf DoThread_18)
                 Th_P(18).Start()
             End If
             If NumTh >= 19 Then
-                Th_P(19) = New System.Threading.Thread(AddressOf DoThreat_19)
+                Th_P(19) = New System.Threading.Thread(AddressOf DoThread_19)
                 Th_P(19).Start()
             End If
             If NumTh >= 20 Then
-                Th_P(20) = New System.Threading.Thread(AddressOf DoThreat_20)
+                Th_P(20) = New System.Threading.Thread(AddressOf DoThread_20)
                 Th_P(20).Start()
             End If
             If NumTh >= 21 Then
-                Th_P(21) = New System.Threading.Thread(AddressOf DoThreat_21)
+                Th_P(21) = New System.Threading.Thread(AddressOf DoThread_21)
                 Th_P(21).Start()
             End If
             If NumTh >= 22 Then
-                Th_P(22) = New System.Threading.Thread(AddressOf DoThreat_22)
+                Th_P(22) = New System.Threading.Thread(AddressOf DoThread_22)
                 Th_P(22).Start()
             End If
             If NumTh >= 23 Then
-                Th_P(23) = New System.Threading.Thread(AddressOf DoThreat_23)
+                Th_P(23) = New System.Threading.Thread(AddressOf DoThread_23)
                 Th_P(23).Start()
             End If
             If NumTh >= 24 Then
-                Th_P(24) = New System.Threading.Thread(AddressOf DoThreat_24)
+                Th_P(24) = New System.Threading.Thread(AddressOf DoThread_24)
                 Th_P(24).Start()
             End If
             If NumTh >= 25 Then
-                Th_P(25) = New System.Threading.Thread(AddressOf DoThreat_25)
+                Th_P(25) = New System.Threading.Thread(AddressOf DoThread_25)
                 Th_P(25).Start()
             End If
             If NumTh >= 26 Then
-                Th_P(26) = New System.Threading.Thread(AddressOf DoThreat_26)
+                Th_P(26) = New System.Threading.Thread(AddressOf DoThread_26)
                 Th_P(26).Start()
             End If
             If NumTh >= 27 Then
-                Th_P(27) = New System.Threading.Thread(AddressOf DoThreat_27)
+                Th_P(27) = New System.Threading.Thread(AddressOf DoThread_27)
                 Th_P(27).Start()
             End If
             If NumTh >= 28 Then
-                Th_P(28) = New System.Threading.Thread(AddressOf DoThreat_28)
+                Th_P(28) = New System.Threading.Thread(AddressOf DoThread_28)
                 Th_P(28).Start()
             End If
             If NumTh >= 29 Then
-                Th_P(29) = New System.Threading.Thread(AddressOf DoThreat_29)
+                Th_P(29) = New System.Threading.Thread(AddressOf DoThread_29)
                 Th_P(29).Start()
             End If
             If NumTh >= 30 Then
-                Th_P(30) = New System.Threading.Thread(AddressOf DoThreat_30)
+                Th_P(30) = New System.Threading.Thread(AddressOf DoThread_30)
                 Th_P(30).Start()
             End If
             If NumTh >= 31 Then
-                Th_P(31) = New System.Threading.Thread(AddressOf DoThreat_31)
+                Th_P(31) = New System.Threading.Thread(AddressOf DoThread_31)
                 Th_P(31).Start()
             End If
             If NumTh >= 32 Then
-                Th_P(32) = New System.Threading.Thread(AddressOf DoThreat_32)
+                Th_P(32) = New System.Threading.Thread(AddressOf DoThread_32)
                 Th_P(32).Start()
             End If
             If NumTh >= 33 Then
-                Th_P(33) = New System.Threading.Thread(AddressOf DoThreat_33)
+                Th_P(33) = New System.Threading.Thread(AddressOf DoThread_33)
                 Th_P(33).Start()
             End If
             If NumTh >= 34 Then
-                Th_P(34) = New System.Threading.Thread(AddressOf DoThreat_34)
+                Th_P(34) = New System.Threading.Thread(AddressOf DoThread_34)
                 Th_P(34).Start()
             End If
             If NumTh >= 35 Then
-                Th_P(35) = New System.Threading.Thread(AddressOf DoThreat_35)
+                Th_P(35) = New System.Threading.Thread(AddressOf DoThread_35)
                 Th_P(35).Start()
             End If
             If NumTh >= 36 Then
-                Th_P(36) = New System.Threading.Thread(AddressOf DoThreat_36)
+                Th_P(36) = New System.Threading.Thread(AddressOf DoThread_36)
                 Th_P(36).Start()
             End If
             If NumTh >= 37 Then
-                Th_P(37) = New System.Threading.Thread(AddressOf DoThreat_37)
+                Th_P(37) = New System.Threading.Thread(AddressOf DoThread_37)
                 Th_P(37).Start()
             End If
             If NumTh >= 38 Then
-                Th_P(38) = New System.Threading.Thread(AddressOf DoThreat_38)
+                Th_P(38) = New System.Threading.Thread(AddressOf DoThread_38)
                 Th_P(38).Start()
             End If
             actualLocus = 0
