@@ -47,7 +47,7 @@ Public Class frmStart
 
     End Sub
 
-    Private Sub AnalysisToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GenerateToolStripMenuItem.Click
+    Private Sub GenerateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GenerateToolStripMenuItem.Click
 
     End Sub
 
@@ -244,7 +244,7 @@ Public Class frmStart
         frmChromAlleles.Show()
     End Sub
 
-    Private Sub TestToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SimToolStripMenuItem.Click
+    Private Sub SimToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SimToolStripMenuItem.Click
         frmSim.Show()
     End Sub
 
@@ -1803,7 +1803,7 @@ L0:
     End Sub
 
 
-    Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles AnalyseToolStripMenuItem.Click
+    Private Sub AnalyseToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AnalyseToolStripMenuItem.Click
 
     End Sub
 End Class
