@@ -26,8 +26,8 @@ Partial Class frmGWAS
         Me.TextBox1 = New System.Windows.Forms.TextBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
-        Me.OpenTAXELStatisticfileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.OpenTaxelStatisticFileToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OpenTasselMLMStatisticFileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
@@ -116,25 +116,25 @@ Partial Class frmGWAS
         'MenuStrip1
         '
         Me.MenuStrip1.ImageScalingSize = New System.Drawing.Size(20, 20)
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OpenTAXELStatisticfileToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(841, 24)
         Me.MenuStrip1.TabIndex = 1
         Me.MenuStrip1.Text = "MenuStrip1"
         '
-        'OpenTAXELStatisticfileToolStripMenuItem
+        'FileToolStripMenuItem
         '
-        Me.OpenTAXELStatisticfileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OpenTaxelStatisticFileToolStripMenuItem1, Me.ToolStripMenuItem3, Me.ToolStripMenuItem1, Me.ToolStripMenuItem2, Me.ToolStripMenuItem4, Me.CloseToolStripMenuItem1})
-        Me.OpenTAXELStatisticfileToolStripMenuItem.Name = "OpenTAXELStatisticfileToolStripMenuItem"
-        Me.OpenTAXELStatisticfileToolStripMenuItem.Size = New System.Drawing.Size(37, 20)
-        Me.OpenTAXELStatisticfileToolStripMenuItem.Text = "File"
+        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OpenTasselMLMStatisticFileToolStripMenuItem, Me.ToolStripMenuItem3, Me.ToolStripMenuItem1, Me.ToolStripMenuItem2, Me.ToolStripMenuItem4, Me.CloseToolStripMenuItem1})
+        Me.FileToolStripMenuItem.Name = "FileToolStripMenuItem"
+        Me.FileToolStripMenuItem.Size = New System.Drawing.Size(37, 20)
+        Me.FileToolStripMenuItem.Text = "File"
         '
-        'OpenTaxelStatisticFileToolStripMenuItem1
+        'OpenTasselMLMStatisticFileToolStripMenuItem
         '
-        Me.OpenTaxelStatisticFileToolStripMenuItem1.Name = "OpenTaxelStatisticFileToolStripMenuItem1"
-        Me.OpenTaxelStatisticFileToolStripMenuItem1.Size = New System.Drawing.Size(235, 22)
-        Me.OpenTaxelStatisticFileToolStripMenuItem1.Text = "Open Tassel MLM statistic file"
+        Me.OpenTasselMLMStatisticFileToolStripMenuItem.Name = "OpenTasselMLMStatisticFileToolStripMenuItem"
+        Me.OpenTasselMLMStatisticFileToolStripMenuItem.Size = New System.Drawing.Size(235, 22)
+        Me.OpenTasselMLMStatisticFileToolStripMenuItem.Text = "Open Tassel MLM statistic file"
         '
         'ToolStripMenuItem3
         '
@@ -585,8 +585,8 @@ Partial Class frmGWAS
 
     Friend WithEvents GroupBox1 As GroupBox
     Friend WithEvents MenuStrip1 As MenuStrip
-    Friend WithEvents OpenTAXELStatisticfileToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents OpenTaxelStatisticFileToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents FileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpenTasselMLMStatisticFileToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents TextBox1 As TextBox
     Friend WithEvents Label1 As Label
     Friend WithEvents Button1 As Button

@@ -40,7 +40,7 @@ Public Class frmGWAS
         Limit_Prob_Ad = Val(TextBox1.Text)
     End Sub
 
-    Private Sub OpenTaxelStatisticFileToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles OpenTaxelStatisticFileToolStripMenuItem1.Click
+    Private Sub OpenTasselMLMStatisticFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpenTasselMLMStatisticFileToolStripMenuItem.Click
         Dim result As DialogResult
         Dim dlg As OpenFileDialog = New OpenFileDialog
         result = dlg.ShowDialog()

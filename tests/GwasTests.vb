@@ -79,7 +79,7 @@ Public Class GwasTests
         File.WriteAllLines(f, rows)
         Using g = OpenGwas()
             Answer(f)
-            g.OpenTaxelStatisticFileToolStripMenuItem1.PerformClick()
+            g.OpenTasselMLMStatisticFileToolStripMenuItem.PerformClick()
             g.Button1.PerformClick()
             Assert.Equal("3", g.TextBox2.Text)
             Assert.Equal("3", g.TextBox10.Text)
