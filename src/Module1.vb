@@ -139,7 +139,7 @@ Module Module1
     Public N_Ident_Loci As Integer 'number of loci with identified effects
     Public ID_Ident_loci(N_Ident_Loci) As Integer
     Public Correct_Ident_loci(N_Ident_Loci) As Integer
-    Public R2_Indent_Loci(N_Ident_Loci) As Double
+    Public R2_Ident_Loci(N_Ident_Loci) As Double
     Public Effects_Ident_Loci(NumLoci, 4) As Double
     Public IdentifiedLocus(NumLoci) As Integer
     Public Estimated_Gen_Value_Parents(NumParents) As Double

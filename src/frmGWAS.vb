@@ -196,9 +196,9 @@ Public Class frmGWAS
                                 ' locus.
                                 ReDim Preserve ID_Ident_loci(0 To N_Ident_Loci)
                                 ReDim Preserve Correct_Ident_loci(0 To N_Ident_Loci)
-                                ReDim Preserve R2_Indent_Loci(0 To N_Ident_Loci)
+                                ReDim Preserve R2_Ident_Loci(0 To N_Ident_Loci)
                                 ID_Ident_loci(N_Ident_Loci) = select_SNP
-                                R2_Indent_Loci(N_Ident_Loci) = R2Mod
+                                R2_Ident_Loci(N_Ident_Loci) = R2Mod
                                 Correct_Ident_loci(N_Ident_Loci) = 0
 
                                 sum_r2_all = sum_r2_all + R2Mod
@@ -321,9 +321,9 @@ Public Class frmGWAS
 
                                 ReDim Preserve ID_Ident_loci(0 To N_Ident_Loci)
                                 ReDim Preserve Correct_Ident_loci(0 To N_Ident_Loci)
-                                ReDim Preserve R2_Indent_Loci(0 To N_Ident_Loci)
+                                ReDim Preserve R2_Ident_Loci(0 To N_Ident_Loci)
                                 ID_Ident_loci(N_Ident_Loci) = select_SNP
-                                R2_Indent_Loci(N_Ident_Loci) = R2Mod
+                                R2_Ident_Loci(N_Ident_Loci) = R2Mod
                                 Correct_Ident_loci(N_Ident_Loci) = 0
 
                                 sum_r2_all = sum_r2_all + R2Mod
@@ -430,7 +430,7 @@ Format_Error:
         Dim cluster() As String
         Dim count_reading As Integer
         Dim ZeilenString As String
-        Dim ID_locus_string, Allele_Lochiokus As String
+        Dim ID_locus_string, Name_Ident_Locus As String
         Dim line_string0, line_string As String
         Dim chromos As Integer
         Dim add_effect_loci As Double
@@ -439,10 +439,10 @@ Format_Error:
         Dim Pdomin As Double
         Dim NumFields, y As Integer
         Dim BetaMLM0 As Double
-        Dim SNP1, SNP2, Dominanzeffekte, ID_loc_Int, Chromosom, NumCorrect_True_Pos_loci, n As Integer
+        Dim SNP1, SNP2, Dominanzeffekte, ID_loc_Int, count_effects, NumCorrect_True_Pos_loci, n As Integer
         Dim ID_Allel As String
         Dim BetaGLM, BetaMLM As Double
-        Dim IndentSNP(0 To N_Ident_Loci, 0 To 4) As Object
+        Dim IdentSNP(0 To N_Ident_Loci, 0 To 4) As Object
         Dim EffectSNP(0 To N_Ident_Loci, 0 To 4) As Object
         Dim Genvalue_estimated_sel, Genvalue_estimated_all, Genvalue_simulated As Double
         Dim NumGeneration, NumLocus, NumChromos, Pos, genome_line, NewL, k, help_car As Integer
@@ -466,7 +466,7 @@ Format_Error:
         ' answer, jumps to Retour with ok still 0.
         On Error GoTo Retour
 
-        Chromosom = 0
+        count_effects = 0
 
         ' ..................................................................................................
         For i = 1 To N_Ident_Loci
@@ -478,16 +478,16 @@ Format_Error:
                 Pos = ID_Ident_loci(i)
                 For Ap = 1 To 4
 
-                    Chromosom = Chromosom + 1
-                    IndentSNP(i, Ap) = EffectAllel(Pos, Ap)
+                    count_effects = count_effects + 1
+                    IdentSNP(i, Ap) = EffectAllel(Pos, Ap)
                 Next
 
             Else
 
                 For Ap = 1 To 4
 
-                    Chromosom = Chromosom + 1
-                    IndentSNP(i, Ap) = 0
+                    count_effects = count_effects + 1
+                    IdentSNP(i, Ap) = 0
                 Next
             End If
 
@@ -566,9 +566,9 @@ Format_Error:
                         ' for A, C, G or T. Any other letter stores nothing, so that allele keeps
                         ' an effect of 0.
                         For j = 1 To N_Ident_Loci
-                            Allele_Lochiokus = NamLocus(ID_Ident_loci(j))
+                            Name_Ident_Locus = NamLocus(ID_Ident_loci(j))
                             ID_loc_Int = ID_Ident_loci(j)
-                            If clust = Allele_Lochiokus Then
+                            If clust = Name_Ident_Locus Then
                                 If ID_Allel$ = "A" Then
                                     ' Half of beta is stored per allele copy. For example, a beta
                                     ' of 0.8 gives 0.4, and a homozygote then adds 2 × 0.4 = 0.8
@@ -662,9 +662,9 @@ Format_Error:
 
                         For j = 1 To N_Ident_Loci
 
-                            Allele_Lochiokus = NamLocus(ID_Ident_loci(j))
+                            Name_Ident_Locus = NamLocus(ID_Ident_loci(j))
                             ID_loc_Int = ID_Ident_loci(j)
-                            If clust = Allele_Lochiokus Then
+                            If clust = Name_Ident_Locus Then
                                 If ID_Allel$ = "A" Then
                                     EffectSNP(j, 1) = BetaMLM / 2
                                     Effects_Ident_Loci(ID_loc_Int, 1) = BetaMLM / 2
@@ -709,25 +709,25 @@ Format_Error:
             FileOpen(2, File_estimate, OpenMode.Output)
             line = "No" & vbTab & "ID" & vbTab & "LocusName" & vbTab & "Allele" & vbTab & "Sim_effect" & vbTab & "Estimated_effect" & vbTab & "true_positive"
             PrintLine(2, line)
-            Dim IndentSNP_effect(0 To N_Ident_Loci * 4) As Double
+            Dim IdentSNP_effect(0 To N_Ident_Loci * 4) As Double
             Dim EffectSNP_effect(0 To N_Ident_Loci * 4) As Double
 
-            Chromosom = 0
+            count_effects = 0
             For i = 1 To N_Ident_Loci
 
                 For j = 1 To 4
                     ' Only alleles with a non-zero simulated effect and a non-zero estimate go
                     ' into the allele correlation. False positives have simulated effects of 0, so
-                    ' they never enter. Filled entries run from index 1 to Chromosom.
-                    If IndentSNP(i, j) <> 0 And EffectSNP(i, j) <> 0 Then
-                        Chromosom = Chromosom + 1
-                        IndentSNP_effect(Chromosom) = IndentSNP(i, j)
-                        EffectSNP_effect(Chromosom) = EffectSNP(i, j)
+                    ' they never enter. Filled entries run from index 1 to count_effects.
+                    If IdentSNP(i, j) <> 0 And EffectSNP(i, j) <> 0 Then
+                        count_effects = count_effects + 1
+                        IdentSNP_effect(count_effects) = IdentSNP(i, j)
+                        EffectSNP_effect(count_effects) = EffectSNP(i, j)
                     End If
                 Next
 
             Next
-            PearsonCoeff = PearsonCorrelation(Chromosom, IndentSNP_effect, EffectSNP_effect)
+            PearsonCoeff = PearsonCorrelation(count_effects, IdentSNP_effect, EffectSNP_effect)
             PearsonCoeff = Math.Round(PearsonCoeff, 3, MidpointRounding.AwayFromZero)
             TextBox7.Text = PearsonCoeff
 
@@ -738,18 +738,18 @@ Format_Error:
 
             ' The first pass only counts true positives so the arrays can hold four alleles per
             ' locus.
-            Chromosom = 0
+            count_effects = 0
             For i = 1 To N_Ident_Loci
                 Significant_loc = ID_Ident_loci(i)
                 If selectedLocus(Significant_loc) = 1 Then
-                    Chromosom = Chromosom + 1
+                    count_effects = count_effects + 1
                 End If
             Next i
 
-            Dim sel_I_effect(0 To Chromosom * 4) As Double
-            Dim sel_E_effect(0 To Chromosom * 4) As Double
+            Dim sel_I_effect(0 To count_effects * 4) As Double
+            Dim sel_E_effect(0 To count_effects * 4) As Double
 
-            Chromosom = 0
+            count_effects = 0
             line = ""
             For i = 1 To N_Ident_Loci
 
@@ -757,15 +757,15 @@ Format_Error:
                 If selectedLocus(Significant_loc) = 1 Then
                     NumCorrect_True_Pos_loci = NumCorrect_True_Pos_loci + 1
                     For j = 1 To 4
-                        Chromosom = Chromosom + 1
-                        sel_I_effect(Chromosom) = IndentSNP(i, j)
-                        sel_E_effect(Chromosom) = EffectSNP(i, j)
-                        Dim IndentAllel_sel_true As String = ""
-                        If j = 1 Then IndentAllel_sel_true = "A"
-                        If j = 2 Then IndentAllel_sel_true = "C"
-                        If j = 3 Then IndentAllel_sel_true = "G"
-                        If j = 4 Then IndentAllel_sel_true = "T"
-                        line = NumCorrect_True_Pos_loci & vbTab & Significant_loc & vbTab & NamLocus(Significant_loc) & vbTab & IndentAllel_sel_true & vbTab & IndentSNP(i, j) _
+                        count_effects = count_effects + 1
+                        sel_I_effect(count_effects) = IdentSNP(i, j)
+                        sel_E_effect(count_effects) = EffectSNP(i, j)
+                        Dim IdentAllel_sel_true As String = ""
+                        If j = 1 Then IdentAllel_sel_true = "A"
+                        If j = 2 Then IdentAllel_sel_true = "C"
+                        If j = 3 Then IdentAllel_sel_true = "G"
+                        If j = 4 Then IdentAllel_sel_true = "T"
+                        line = NumCorrect_True_Pos_loci & vbTab & Significant_loc & vbTab & NamLocus(Significant_loc) & vbTab & IdentAllel_sel_true & vbTab & IdentSNP(i, j) _
                                & vbTab & EffectSNP(i, j) & vbTab & Correct_Ident_loci(i)
                         PrintLine(2, line)
                     Next
@@ -773,7 +773,7 @@ Format_Error:
             Next i
             FileClose(2)
             Dim PearsonCoeff2 As Double
-            PearsonCoeff2 = PearsonCorrelation(Chromosom, sel_I_effect, sel_E_effect)
+            PearsonCoeff2 = PearsonCorrelation(count_effects, sel_I_effect, sel_E_effect)
             PearsonCoeff2 = Math.Round(PearsonCoeff2, 3, MidpointRounding.AwayFromZero)
 
 
