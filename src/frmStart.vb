@@ -628,7 +628,6 @@ L0:
         ' Splitting into parts limits memory. Per individual only the current part's slice is
         ' kept, and stGenotype and lineSNP are erased once the part is written.
         NumParts = Val(InputBox("Number of steps for data reading and writing?"))
-        NumParts = Val(NumParts)
         ' Zero or negative values become a single part.
         If NumParts < 1 Then NumParts = 1
         ReDim Loci_L1(NumParts), Loci_L2(NumParts)
@@ -660,8 +659,6 @@ L0:
         Next
         Dim line1 As String
         Dim line2 As String
-        line1 = ""
-        line2 = ""
         line1 = "rs" & vbTab & "alleles" & vbTab & "chrom" & vbTab & "pos" & vbTab & "strand" & vbTab & "assembly" & vbTab _
                      & "center" & vbTab & "protLSID" & vbTab & "assayLSID" & vbTab & "panelLSID" & vbTab & "QCcode"
         line2 = line1 + vbTab + name
@@ -940,7 +937,7 @@ L0:
             ProgressBar1.Value = 1
             Count1 = 0
             For Locus = Loci_L1(Part) To Loci_L2(Part)
-                PrintLine(1, CType(lineSNP(Locus), String))
+                PrintLine(1, lineSNP(Locus))
                 Count1 = Count1 + 1
                 If Count1 = 10 Then
                     ProgressBar1.Value = Locus
@@ -964,8 +961,6 @@ L0:
             ProgressBar2.Value = m_available
             Label1.Text = ""
             ProgressBar1.Value = 1
-            Erase stGenotype
-            Erase lineSNP
 
             Application.DoEvents()
         Next
@@ -1431,7 +1426,6 @@ L0:
         ' = 12.
         iniG = (loc - 1) * 5
         iniA = ((loc - 1) * 5) + 2
-        st = ""
         Dim k As Integer
         Dim G As String
         Dim A As String
@@ -1487,8 +1481,6 @@ L0:
         Next
         Dim line1 As String
         Dim line2 As String
-        line1 = ""
-        line2 = ""
         line1 = "rs" & vbTab & "alleles" & vbTab & "chrom" & vbTab & "pos" & vbTab & "strand" & vbTab & "assembly" & vbTab _
                      & "center" & vbTab & "protLSID" & vbTab & "assayLSID" & vbTab & "panelLSID" & vbTab & "QCcode"
         line2 = line1 + vbTab + name
@@ -1496,7 +1488,6 @@ L0:
         PrintLine(1, line2)
         FileClose(1)
         NumParts = Val(InputBox("Number of steps for data reading and writing?"))
-        NumParts = Val(NumParts)
         If NumParts < 1 Then NumParts = 1
         ReDim Loci_L1(NumParts), Loci_L2(NumParts)
 
@@ -1767,7 +1758,7 @@ L0:
             ProgressBar1.Value = 1
             Count1 = 0
             For Locus = Loci_L1(Part) To Loci_L2(Part)
-                PrintLine(1, CType(lineSNP(Locus), String))
+                PrintLine(1, lineSNP(Locus))
                 Count1 = Count1 + 1
                 If Count1 = 10 Then
                     ProgressBar1.Value = Locus
