@@ -279,8 +279,6 @@ Partial Public Class frmSim
         Dim kk As Integer
 
 
-        Dim rader As String
-
         Dim textFile1 As System.IO.StreamReader
         textFile1 = New System.IO.StreamReader(file)
 
@@ -302,8 +300,7 @@ Partial Public Class frmSim
 
             If SNPselectedgBLUP(kk) = 1 Then
                 ' A row such as "0<tab>1<tab>2" contributes "012".
-                rader = row.Replace(vbTab, "")
-                Genotypes_Pop1(a) = Genotypes_Pop1(a) & rader
+                Genotypes_Pop1(a) = Genotypes_Pop1(a) & row.Replace(vbTab, "")
             End If
 
 
@@ -396,12 +393,10 @@ Partial Public Class frmSim
             genValue_P(i) = genValue(i)
             Dim file_source As String
             Dim file_out As String
-            Dim file_in As String
             ' With NumGen = 5 and i = 3, this copies F5\F5_3.txt over Parents\P_3.txt. An existing
             ' target is overwritten and a missing source throws.
             file_source = File11 & "F" & CStr(NumGen) & "_" & i & ".txt"
             file_out = File & "P_" & CStr(i) & ".txt"
-            file_in = file_source
             System.IO.File.Copy(file_source, file_out, True)
 
         Next i
@@ -434,7 +429,6 @@ Partial Public Class frmSim
         For i = 1 To NumParents
 
             Dim row2 As String
-            row2 = ""
             row2 = CStr(i)
 
             ' Always 100 ancestry pairs per parent, giving 201 fields per row.

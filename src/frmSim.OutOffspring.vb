@@ -82,20 +82,16 @@ Partial Public Class frmSim
                         If EffectAllel(l, m) <> 0 Then FreqAllel_Gen(i, NoIdentifiedLoci) = FreqAllel_Gen(i, NoIdentifiedLoci) + 1
                     End If
                 Next m
-                Dim x1 As Double = SL_Effects(j, NoIdentifiedLoci)
             End If
             ' The estimated value is summed only when opt_Select_Ind is 4; otherwise it stays 0.
             If opt_Select_Ind = 4 Then
                 If IdentifiedLocus(l) = 1 Then
-                    Dim SG As Integer
                     For m = 1 To 4
                         If w1_F(l) = m Then
                             Estimated_Gen_Value_Offspring(j) = Estimated_Gen_Value_Offspring(j) + Effects_Ident_Loci(l, m)
-                            SG = 1
                         End If
                         If m1_F(l) = m Then
                             Estimated_Gen_Value_Offspring(j) = Estimated_Gen_Value_Offspring(j) + Effects_Ident_Loci(l, m)
-                            SG = 1
                         End If
                     Next m
                 End If

@@ -162,11 +162,6 @@ Partial Public Class frmSim
             Me.CheckBox7.Checked = False
             Me.CheckBox8.Checked = False
             Me.CheckBox9.Checked = True
-            opt_Select_Ind = 5
-            Me.CheckBox5.Checked = False
-            Me.CheckBox6.Checked = False
-            Me.CheckBox7.Checked = False
-            Me.CheckBox8.Checked = False
             Me.CheckBox4.Checked = True ' overwrite mass selection
             Me.CheckBox1.Checked = False
             Me.CheckBox2.Checked = False
@@ -220,7 +215,6 @@ Partial Public Class frmSim
                 Dim m_2 As Integer '------------------------------------m_2
                 Dim Allel_w As Integer
                 Dim Allel_m As Integer
-                Dim PHEN As Double
                 Randomize()
                 ' Rnd() lies in [0, 1) and assigning to Integer rounds to nearest, so k can come
                 ' out 0 or N_NewGen. The clamps keep the mate index in 1..N_NewGen. The mate k is
@@ -253,7 +247,6 @@ Partial Public Class frmSim
                     Else
                         Dim Dif_fract As Double
                         Dim DifCM As Double
-                        Dim ChanceOfX As Double
                         Dim RRX As Double
                         Dif_fract = frac - fractF
                         ' Crossover chance grows with the distance to the previous causal locus on
@@ -265,7 +258,6 @@ Partial Public Class frmSim
                         If RRX < DifCM Then
                             IsCrossover = 1
                         End If
-                        ChanceOfX = Dif_fract
                     End If
                     ' fractF moves to every locus, so distances are measured from the previous
                     ' causal locus, not from the chromosome start. Only differences of frac are
@@ -361,8 +353,6 @@ Partial Public Class frmSim
         Dim Phen_w(NumParents, NumCausalLoci) As Double
         Dim Phen_w_mean(NumParents) As Double
         Dim Phen_w_var(NumCausalLoci) As Double
-        Dim w_1 As Double            '------------------------------------w_1
-        Dim w_2 As Double            '------------------------------------w_2
         Dim num_cL1 As Integer       '------------------------------------num_cL
         For w = 1 To NumParents
             For c = 1 To NumCausalLoci
@@ -419,7 +409,6 @@ Partial Public Class frmSim
                 End If
             Next
             Ac_Sum_Var = Ac_Sum_Var + Phen_w_var(NumMax)
-            Dim Dum1 As Object = Ac_Sum_Var
             If NumMax > 0 And Ac_Sum_Var < PercNow Then
                 Selected_Causal_SNP(NumMax) = 1
                 CountLoci = CountLoci + 1
@@ -442,10 +431,6 @@ Partial Public Class frmSim
         End If
         ReDim Ind_GeneMarker_value(N_NewGen)
         Dim num_cL1 As Integer       '------------------------------------num_cL
-        Dim w_1 As Integer           '------------------------------------w_1
-        Dim w_2 As Integer           '------------------------------------w_2
-        Dim m_1 As Integer           '------------------------------------m_1
-        Dim m_2 As Integer           '------------------------------------m_2
         ' This copies the same parent genotypes as in TestPedigrees, so either routine can run
         ' first in generation 1.
         If GenNo = 1 Then '(re)create genotypes for all parents
@@ -480,19 +465,9 @@ Partial Public Class frmSim
     ''' files, and Counter counts one finished offspring call.
     ''' </summary>
     Private Sub DoOffspring()
-        Dim NoGen As Integer
-        Dim NoInd As Integer
-        Dim FileOut As String
-        Dim fileMother1 As String
-        Dim fileFather As String
-        NoGen = Me.NoGen
-        NoInd = Me.NoInd
-        FileOut = Dir_1
-        fileMother1 = Me.fileMother
-        fileFather = Me.fileFather
         '-----------------------------------------------------
-        Segregate(fileMother1, fileFather)
-        OutOffspring(NoGen, NoInd, FileOut, fileMother1, fileFather)
+        Segregate(fileMother, fileFather)
+        OutOffspring(NoGen, NoInd, Dir_1, fileMother, fileFather)
         '-----------------------------------------------------
         Counter = Counter + 1
     End Sub
@@ -549,7 +524,7 @@ Partial Public Class frmSim
             AddressOf DoSeeds_21, AddressOf DoSeeds_22, AddressOf DoSeeds_23, AddressOf DoSeeds_24, AddressOf DoSeeds_25, AddressOf DoSeeds_26, AddressOf DoSeeds_27, AddressOf DoSeeds_28, AddressOf DoSeeds_29, AddressOf DoSeeds_30,
             AddressOf DoSeeds_31, AddressOf DoSeeds_32, AddressOf DoSeeds_33, AddressOf DoSeeds_34, AddressOf DoSeeds_35, AddressOf DoSeeds_36, AddressOf DoSeeds_37, AddressOf DoSeeds_38}
         ' The same worker count as the other multi-threaded parts: ProcessorCount - 2, kept in 1..38.
-        Dim NumTh As Integer = Math.Max(1, Math.Min(38, Environment.ProcessorCount - 2))
+        Dim NumTh As Integer = Math.Max(1, Math.Min(seeds.Length, Environment.ProcessorCount - 2))
         ReDim P1_G(NumTh), P2_G(NumTh), Deliverable_Th(NumTh)
         ReDim F_An_w(NumInd, Math.Max(NumGen, 100)), F_An_m(NumInd, Math.Max(NumGen, 100))
         ProgressBar2.Visible = True
