@@ -256,25 +256,20 @@ Partial Public Class frmSim
             t(38).Start()
         End If
 
-        ' This must equal the N used for the split. The wait loop ends only when the counters add
-        ' up to exactly this value.
-        Dim NMax As Int32
-        If MultiThread = 1 Then NMax = NumParents
-        If MultiThread = 2 Then NMax = N_Pop1
-        If MultiThread = 3 Then NMax = N_Pop2
+        ' The wait loop ends only when the counters add up to exactly the N used for the split.
         Dim Iprog As Int32 = 0
 
         ProgressBar2.Minimum = 0
-        ProgressBar2.Maximum = NMax
+        ProgressBar2.Maximum = N
         ProgressBar2.Visible = True
         ' Each pass recomputes the total from zero instead of adding to the last total. The
         ' counters already hold cumulative values per worker.
-        While Iprog < NMax
+        While Iprog < N
             Iprog = 0
             For i = 1 To NumTR_R1
                 Iprog = Iprog + Deliverable_R1(i)
             Next i
-            ' The total can never pass NMax, because each item is counted once by the worker that
+            ' The total can never pass N, because each item is counted once by the worker that
             ' owns it. That keeps Value inside Minimum..Maximum.
             If Iprog > 0 Then
                 ProgressBar2.Value = Iprog

@@ -287,11 +287,9 @@ Partial Public Class frmSim
         Dim filenameR As String
         Dim script As String
         Dim Cline As String
-        Dim PathR As String
         Dim fileLocation As String
         Dim countDel As Integer
         Dim R_p As System.Diagnostics.Process
-        Dim Pa As String
         Dim Pb As String
 
         If i = 1 Then
@@ -485,7 +483,6 @@ Partial Public Class frmSim
 
             FileClose(1)
 
-            filename = ""
             filename = Path_R_Dir & "output.txt"
 
             ' A leftover output.txt would end the wait loop below before R has run.
@@ -507,10 +504,8 @@ Partial Public Class frmSim
             script = "library(rrBLUP)"
             PrintLine(1, script)
 
-            PathR = Path_R_Dir
-
             ' R string literals treat a backslash as an escape, so the path uses forward slashes.
-            Pb = PathR.Replace("\", "/")
+            Pb = Path_R_Dir.Replace("\", "/")
 
             script = "setwd(" & Chr(34) & Pb & Chr(34) & ")"
             PrintLine(1, script)
@@ -540,9 +535,7 @@ Partial Public Class frmSim
             script = "pred <- " & (N_Pop1 + 1) & ":" & (N_Pop1 + N_Pop2)
             PrintLine(1, script)
 
-            filename = "RR"
-
-            script = "ans <- kinship.BLUP" & "(" & "y=y[train]," & "G.train=G[train,]," & "G.pred=G[pred,]," & "K.method=" & Chr(34) & filename & Chr(34) & ")"
+            script = "ans <- kinship.BLUP" & "(" & "y=y[train]," & "G.train=G[train,]," & "G.pred=G[pred,]," & "K.method=" & Chr(34) & "RR" & Chr(34) & ")"
             PrintLine(1, script)
 
             filename = "output.txt"
@@ -573,8 +566,7 @@ Partial Public Class frmSim
 
             R_p.StartInfo.WorkingDirectory = Path_R_Dir
 
-            Pa = Path_R_Dir & "R_script.r"
-            Pb = Pa.Replace("\", "/")
+            Pb = fileLocation.Replace("\", "/")
 
             R_p.StartInfo.Arguments = Pb
             R_p.StartInfo.UseShellExecute = False
@@ -583,7 +575,6 @@ Partial Public Class frmSim
 
             countDel = 1
 
-            filename = ""
             filename = Path_R_Dir & "output.txt"
 
             Label20.Text = "gBLUP - executing R-script!"
@@ -849,7 +840,6 @@ Partial Public Class frmSim
         Dim resultr As Integer
         Dim dataRead As String
 
-        dataRead = ""
         dataRead = ""
 
         For SNP_NR = 0 To N_SNPs_GS - 1 'SNP has been selected
