@@ -55,16 +55,13 @@ Public Class frmGWAS
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim j, n, L, ic, ii, findeX, reading_head As Integer
+        Dim L As Integer
         Dim line_string0, line_string As String
-        Dim strarray() As String
         Dim field As String
         Dim isP_val As Double
         Dim cluster() As String
-        Dim Locus_Sel As Boolean
         Dim select_SNP, count_reading, Numfields, read_ok As Integer
-        Dim sum_r2_all, sum_r2_sel, Correct_Ident_SNPs, R2_all, R2_sel, Prop_SNP_true, Prop_SNP_false As Double
-        Dim Correct_IdentL_String As String
+        Dim sum_r2_all, sum_r2_sel As Double
         Dim Chromosoma As Integer
         Dim SNP1, SNP2 As Double
         Dim Ap1, Ap2 As Integer
@@ -74,10 +71,6 @@ Public Class frmGWAS
         Dim BetaGLM, F, R2Mod, SnpChr, Ploci, Pdom, SnpPos, alpha, critF As Double
         Dim Dominanzeffekte As Integer
         Dim prop_true_pos, prop_false_pos As Double
-        Dim File_Identified As String
-        Dim id_effect As Integer
-        Dim TextLine As Integer
-        Dim Effekt, SumEffekt_true As Double
         Dim Name_Covar As String
         Dim ID_loc As String
 
@@ -129,8 +122,6 @@ Public Class frmGWAS
                             Application.DoEvents()
                             count_reading = 0
                         End If
-
-                        reading_head = 0
 
                         Numfields = 0
                         ' Record 0 is the header and is skipped.
@@ -256,8 +247,6 @@ Public Class frmGWAS
                             Application.DoEvents()
                             count_reading = 0
                         End If
-
-                        reading_head = 0
 
                         Numfields = 0
                         If L > 0 Then
@@ -424,36 +413,26 @@ Format_Error:
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
-        Dim ok, Reading_head, i, L, j, x_getr, nn As Integer
+        Dim ok, i, L, j As Integer
         Dim line As String
-        Dim File_tassel_effects, field As String
+        Dim field As String
         Dim cluster() As String
-        Dim count_reading As Integer
         Dim ZeilenString As String
         Dim ID_locus_string, Name_Ident_Locus As String
         Dim line_string0, line_string As String
-        Dim chromos As Integer
-        Dim add_effect_loci As Double
-        Dim R2_der_SNP As String
-        Dim True_Positive As Integer
         Dim Pdomin As Double
-        Dim NumFields, y As Integer
-        Dim BetaMLM0 As Double
         Dim SNP1, SNP2, Dominanzeffekte, ID_loc_Int, count_effects, NumCorrect_True_Pos_loci, n As Integer
         Dim ID_Allel As String
         Dim BetaGLM, BetaMLM As Double
         Dim IdentSNP(0 To N_Ident_Loci, 0 To 4) As Object
         Dim EffectSNP(0 To N_Ident_Loci, 0 To 4) As Object
         Dim Genvalue_estimated_sel, Genvalue_estimated_all, Genvalue_simulated As Double
-        Dim NumGeneration, NumLocus, NumChromos, Pos, genome_line, NewL, k, help_car As Integer
-        Dim par, NumIndividuals As Integer
-        Dim ReadString, Header_line As String
-        Dim pp As Integer
+        Dim NumGeneration, Pos, k As Integer
+        Dim par As Integer
+        Dim ReadString As String
         Dim Genvalue_all() As Double
         Dim Genvalue_est_all() As Double
         Dim Genvalue_est_sel() As Double
-        Dim AlphaNum As Double
-        Dim AlphaNum_sel As Double
 
 
         ' Rows are locus numbers and columns are alleles 1 to 4. The array is reset on every run,
@@ -466,8 +445,6 @@ Format_Error:
         ' answer, jumps to Retour with ok still 0.
         On Error GoTo Retour
 
-        count_effects = 0
-
         ' ..................................................................................................
         For i = 1 To N_Ident_Loci
 
@@ -478,7 +455,6 @@ Format_Error:
                 Pos = ID_Ident_loci(i)
                 For Ap = 1 To 4
 
-                    count_effects = count_effects + 1
                     IdentSNP(i, Ap) = EffectAllel(Pos, Ap)
                 Next
 
@@ -486,7 +462,6 @@ Format_Error:
 
                 For Ap = 1 To 4
 
-                    count_effects = count_effects + 1
                     IdentSNP(i, Ap) = 0
                 Next
             End If
@@ -505,10 +480,8 @@ Format_Error:
             ProgressBar1.Minimum = 1
             ProgressBar1.Maximum = NumLoci
             Dim clust As String = ""
-            Dim count_The_clusts, Num_Clusts As Integer
+            Dim count_The_clusts As Integer
             Dim Name_Clust As String = ""
-            Dim ID_covar As Integer
-            Dim ID_cluster As Integer
 
 
             Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(File_Tassel_GLM_effects)
@@ -520,7 +493,6 @@ Format_Error:
                 Do While Not MyReader.EndOfData
                     i = i + 1
                     cluster = MyReader.ReadFields
-                    Reading_head = 0
 
                     j = 0
 
@@ -549,7 +521,6 @@ Format_Error:
                                 End If
                                 ProgressBar1.Value = count_The_clusts
                                 Application.DoEvents()
-                                Reading_head = 0
 
                             End If
                             If j = 3 Then SNP1 = CInt(line_string)
@@ -587,7 +558,6 @@ Format_Error:
                                 If ID_Allel$ = "T" Then
                                     EffectSNP(j, 4) = BetaGLM / 2
                                     Effects_Ident_Loci(ID_loc_Int, 4) = BetaGLM / 2
-                                    Reading_head = 1
                                 End If
                                 Exit For
                             End If
@@ -608,10 +578,8 @@ Format_Error:
             ProgressBar1.Maximum = NumLoci
 
             Dim clust As String = ""
-            Dim count_The_clusts, Num_Clusts As Integer
+            Dim count_The_clusts As Integer
             Dim Name_Clust As String = ""
-            Dim ID_covar As Integer
-            Dim ID_cluster As Integer
 
 
             Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(File_Tassel_MLM_effects)
@@ -623,7 +591,6 @@ Format_Error:
                 Do While Not MyReader.EndOfData
                     i = i + 1
                     cluster = MyReader.ReadFields
-                    Reading_head = 0
 
                     j = 0
 
@@ -649,7 +616,6 @@ Format_Error:
                                 End If
                                 ProgressBar1.Value = count_The_clusts
                                 Application.DoEvents()
-                                Reading_head = 0
 
                             End If
                             If j = 3 Then SNP1 = CInt(line_string)
@@ -680,7 +646,6 @@ Format_Error:
                                 If ID_Allel$ = "T" Then
                                     EffectSNP(j, 4) = BetaMLM / 2
                                     Effects_Ident_Loci(ID_loc_Int, 4) = BetaMLM / 2
-                                    Reading_head = 1
                                 End If
                                 Exit For
                             End If
@@ -784,7 +749,6 @@ Format_Error:
         End If
 
         Dim File_genvalues As String
-        Dim GenvalDiff, GenvalDiff_all, GenvalDiff_sel As Double
         File_genvalues = ProjectDir & "\main\out_genetic_values.csv"
         FileOpen(2, File_genvalues, OpenMode.Output)
         line = "No" & vbTab & "GenvalueSimulated" & vbTab & "GenvalueEsitmated_all_SNPs" & vbTab & "GenvaluesEstimated_true_positive_SNPs"
@@ -867,11 +831,9 @@ Format_Error:
                     For k = 1 To 4
                         If SNP1 = k Then
                             Genvalue_estimated_all = Genvalue_estimated_all + Effects_Ident_Loci(i, k)
-                            help_car = 1
                         End If
                         If SNP2 = k Then
                             Genvalue_estimated_all = Genvalue_estimated_all + Effects_Ident_Loci(i, k)
-                            help_car = 1
                         End If
                     Next
                 End If
