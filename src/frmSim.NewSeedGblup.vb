@@ -621,8 +621,6 @@ Partial Public Class frmSim
                     Dim currentFieldP As String
                     Dim currentFieldText As String
 
-                    Dim currentField As Integer = 0
-
                     Dim fieldcount As Integer = 0
 
                     For Each currentFieldP In fieldsP 'read polymorphism

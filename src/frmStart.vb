@@ -435,13 +435,11 @@ L0:
             '      Loop through all rows and read in line the data for each locus.
             Dim currentField As String
             Dim NumLocus As Integer
-            Dim X As Integer
             t = 0
             Do While Not MyReader.EndOfData
                 LineNumber = LineNumber + 1
                 currentRow = MyReader.ReadFields()
                 NumLocus = 0
-                X = 0
                 Dim Value As String
                 Dim k As Integer = 0
                 For Each currentField In currentRow
@@ -525,12 +523,10 @@ L0:
             Dim currentRow As String()
             '      Loop through all rows and read in line the data for each locus.
             Dim currentField As String
-            Dim NumLocus As Integer
             Dim X As Integer
             Do While Not MyReader.EndOfData
                 LineNumber = LineNumber + 1
                 currentRow = MyReader.ReadFields()
-                NumLocus = 0
                 X = 0
                 Dim Value As String
                 Dim k As Integer = 0
@@ -541,7 +537,6 @@ L0:
                     '       Fill locus name
                     If LineNumber > 1 Then
                         '   k=1   ' Locus;Chromosome;ChromLocus;Allel_A;Allel_C;Allel_G;Allel_T;EffectAllel_A;EffectAllel_C;EffectAllel_G;EffectAllel_T;QG_locus;FreAlleleSel
-                        NumLocus = LineNumber - 1
                         If k = 1 Then
                             X = Value
                             selectedLocus(X) = 1 ' selected locus for the trait
