@@ -1,6 +1,6 @@
 Imports SnpScan.Module1
 
-''' <summary>Issue 7: Forward Simulation with genomic BLUP, through R and the rrBLUP stand-in.</summary>
+''' <summary>Forward Simulation with genomic BLUP, through R and the rrBLUP stand-in.</summary>
 Public Class GblupTests
     <Theory>
     <InlineData(10)>

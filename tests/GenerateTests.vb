@@ -1,6 +1,6 @@
 Imports SnpScan.Module1
 
-''' <summary>Issues 3 to 5: the Generate Data menu, step by step, as a user runs it.</summary>
+''' <summary>The Generate Data menu, step by step, as a user runs it.</summary>
 Public Class GenerateTests
     ''' <summary>New Project's fields, then Chromosomes + Alleles with the given percentages.</summary>
     Public Shared Sub MakeGenome(nLoci As Integer, bi As Integer, ca95 As Integer)

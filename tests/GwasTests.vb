@@ -1,6 +1,6 @@
 Imports SnpScan.Module1
 
-''' <summary>Issue 8: Analyse > GWAS, with TASSEL-format files written for the test.</summary>
+''' <summary>Analyse > GWAS, with TASSEL-format files written for the test.</summary>
 Public Class GwasTests
     Private Shared causal As Integer(), falsePos As Integer()
 

@@ -1,6 +1,6 @@
 Imports SnpScan.Module1
 
-''' <summary>Issue 5: Generate Data > Parents, then Open Project and Save parents as Hapmap-file.</summary>
+''' <summary>Generate Data > Parents, then Open Project and Save parents as Hapmap-file.</summary>
 Public Class ParentsTests
     ''' <summary>A whole project: genome, architecture with 5 causal loci, and parents.</summary>
     Public Shared Sub MakeProject(nLoci As Integer, nParents As Integer)

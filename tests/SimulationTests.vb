@@ -1,6 +1,6 @@
 Imports SnpScan.Module1
 
-''' <summary>Issue 6: Forward Simulation, promoting the last generation and the offspring export.</summary>
+''' <summary>Forward Simulation, promoting the last generation and the offspring export.</summary>
 Public Class SimulationTests
     ''' <summary>Opens the Forward Simulation window on the current project and sets its boxes.</summary>
     Public Shared Function OpenSim(generations As Integer, individuals As Integer, percentW As Integer, percentM As Integer) As frmSim

@@ -1,6 +1,6 @@
 Imports SnpScan.Module1
 
-''' <summary>Issue 2: start, New Project, Save Project, About and End.</summary>
+''' <summary>Start, New Project, Save Project, About and End.</summary>
 Public Class StartTests
     <Fact>
     Public Sub Start_disables_the_menus_that_need_data()
