@@ -378,10 +378,10 @@ Partial Public Class frmSim
         ' Every individual of the last generation becomes a parent, so the ancestry loop below
         ' covers the same count as the copy loop.
         NumParents = NumInd
-        Dim File As String
-        File = ProjectDir & "\Parents\"
-        Dim File11 As String
-        File11 = ProjectDir & "\F" & NumGen & "\"
+        Dim ParentsDir As String
+        ParentsDir = ProjectDir & "\Parents\"
+        Dim LastGenDir As String
+        LastGenDir = ProjectDir & "\F" & NumGen & "\"
         ' ReDim discards earlier contents. Slots 1 to NumInd are filled below and slot 0 is
         ' unused.
         ReDim Phenotype_P(NumInd)
@@ -395,8 +395,8 @@ Partial Public Class frmSim
             Dim file_out As String
             ' With NumGen = 5 and i = 3, this copies F5\F5_3.txt over Parents\P_3.txt. An existing
             ' target is overwritten and a missing source throws.
-            file_source = File11 & "F" & CStr(NumGen) & "_" & i & ".txt"
-            file_out = File & "P_" & CStr(i) & ".txt"
+            file_source = LastGenDir & "F" & CStr(NumGen) & "_" & i & ".txt"
+            file_out = ParentsDir & "P_" & CStr(i) & ".txt"
             System.IO.File.Copy(file_source, file_out, True)
 
         Next i
