@@ -938,17 +938,17 @@ Retour:
         If File_out = "" Then Exit Sub
         Dim linestring1 As String = ""
         FileOpen(1, File_out, OpenMode.Output)
-        Dim [iN], ID_Loc As Integer
+        Dim i, ID_Loc As Integer
         linestring1 = "No_SNP" & vbTab & "Name_SNP" & vbTab & "True_Positive" & vbTab & "Effect_A" & vbTab & "Effect_C" & vbTab & "Effect_G" & vbTab & "Effect_T"
         PrintLine(1, linestring1)
-        For [iN] = 1 To N_Ident_Loci
+        For i = 1 To N_Ident_Loci
             linestring1 = ""
-            ID_Loc = ID_Ident_loci([iN])
+            ID_Loc = ID_Ident_loci(i)
 
             ' The effect columns follow allele order A, C, G, T, as filled from the effects file.
-            linestring1 = ID_Loc & vbTab & NamLocus(ID_Loc) & vbTab & Correct_Ident_loci([iN]) & vbTab & Effects_Ident_Loci(ID_Loc, 1) & vbTab & Effects_Ident_Loci(ID_Loc, 2) & vbTab & Effects_Ident_Loci(ID_Loc, 3) & vbTab & Effects_Ident_Loci(ID_Loc, 4)
+            linestring1 = ID_Loc & vbTab & NamLocus(ID_Loc) & vbTab & Correct_Ident_loci(i) & vbTab & Effects_Ident_Loci(ID_Loc, 1) & vbTab & Effects_Ident_Loci(ID_Loc, 2) & vbTab & Effects_Ident_Loci(ID_Loc, 3) & vbTab & Effects_Ident_Loci(ID_Loc, 4)
             PrintLine(1, linestring1)
-        Next [iN]
+        Next i
         FileClose(1)
     End Sub
 End Class
